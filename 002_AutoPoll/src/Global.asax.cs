@@ -1,0 +1,69 @@
+using System;
+using System.ComponentModel;
+using System.Web;
+using System.Web.SessionState;
+
+namespace AutoPoll
+{
+	/// <summary>
+	/// Summary description for Global.
+	/// </summary>
+	public class Global : System.Web.HttpApplication
+	{
+		/// <summary>
+		/// Required designer variable.
+		/// </summary>
+		private System.ComponentModel.IContainer components = null;
+
+		public Global()
+		{
+			InitializeComponent();
+		}	
+		
+		public void Application_Start(Object sender, EventArgs e)
+		{
+
+		}
+
+		public void Session_Start(Object sender, EventArgs e)
+		{
+
+		}
+
+		public void Application_BeginRequest(Object sender, EventArgs e)
+		{
+
+		}
+
+		public void Application_AuthenticateRequest(Object sender, EventArgs e)
+		{
+
+		}
+
+		public void Application_Error(Object sender, EventArgs e)
+		{
+
+		}
+
+		public void Session_End(Object sender, EventArgs e)
+		{
+
+		}
+
+		public void Application_End(Object sender, EventArgs e)
+		{
+
+		}
+			
+		#region Web Form Designer generated code
+		/// <summary>
+		/// Required method for Designer support - do not modify
+		/// the contents of this method with the code editor.
+		/// </summary>
+		private void InitializeComponent()
+		{    
+			this.components = new System.ComponentModel.Container();
+		}
+		#endregion
+	}
+}
