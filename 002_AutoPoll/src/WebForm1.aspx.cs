@@ -99,9 +99,9 @@ namespace AutoPoll
 									  RIL,
 									  false,
 									  60,
-									  ref RIResult,
-									  ref Errors,
-									  ref SubscrHandle);
+									  out RIResult,
+									  out Errors,
+									  out SubscrHandle);
 
 				if (Errors != null && Errors.Length > 0)
 				{
@@ -152,10 +152,10 @@ namespace AutoPoll
 													  false,
 													  2000,
 													  false,
-													  ref InvalidSubscrHandles,
-													  ref RIL,
-													  ref Errors,
-													  ref ExchangeLifetimeState);
+													  out InvalidSubscrHandles,
+													  out RIL,
+													  out Errors,
+													  out ExchangeLifetimeState);
 
 				if (InvalidSubscrHandles.Length > 0)
 					return false;

@@ -10,9 +10,10 @@ namespace AutoPoll.xmldasrv {
     
     
     /// <summary>
-    /// Proxy for the XML data-access SOAP service. Every call is document/literal with bare
-    /// parameters, so each argument becomes its own element or attribute directly under the SOAP
-    /// body. Renaming a parameter, or an XmlElement or XmlAttribute name, changes the wire format.
+    /// Proxy for the XML data-access SOAP service. Every call is document/literal with wrapped
+    /// parameters, so each argument becomes an element or attribute of the operation's element in
+    /// the SOAP body. Renaming a parameter, or an XmlElement or XmlAttribute name, changes the wire
+    /// format.
     /// </summary>
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.ComponentModel.DesignerCategoryAttribute("code")]
@@ -42,13 +43,12 @@ namespace AutoPoll.xmldasrv {
         
         /// <summary>
         /// The reply carries the ReplyBase first and then the out values. Invoke returns them in
-        /// that order: results[0] is the return value, and results[1] onward follow the ref
+        /// that order: results[0] is the return value, and results[1] onward follow the out
         /// parameters in their declared order.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetStatus", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
-        public ReplyBase GetStatus([System.Xml.Serialization.XmlAttributeAttribute()] string LocaleID, [System.Xml.Serialization.XmlAttributeAttribute()] string ClientRequestHandle, ref ServerStatus Status) {
-            // Status is ref only so it can carry the reply. Its incoming value is never sent and
-            // is always overwritten.
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetStatus", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        public ReplyBase GetStatus([System.Xml.Serialization.XmlAttributeAttribute()] string LocaleID, [System.Xml.Serialization.XmlAttributeAttribute()] string ClientRequestHandle, out ServerStatus Status) {
+            // Status is out only: it carries the reply and is never sent.
             object[] results = this.Invoke("GetStatus", new object[] {
                         LocaleID,
                         ClientRequestHandle});
@@ -66,7 +66,7 @@ namespace AutoPoll.xmldasrv {
         /// The index mapping must match GetStatus exactly. If the two drift apart, the async path
         /// silently reads the wrong slot or throws InvalidCastException.
         /// </summary>
-        public ReplyBase EndGetStatus(System.IAsyncResult asyncResult, ref ServerStatus Status) {
+        public ReplyBase EndGetStatus(System.IAsyncResult asyncResult, out ServerStatus Status) {
             object[] results = this.EndInvoke(asyncResult);
             Status = ((ServerStatus)(results[1]));
             return ((ReplyBase)(results[0]));
@@ -76,8 +76,8 @@ namespace AutoPoll.xmldasrv {
         /// Errors is an array mapped to repeated Errors elements. If the reply has no Errors
         /// elements, it comes back null rather than as an empty array.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Read", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
-        public ReplyBase Read(RequestOptions Options, ReadRequestItemList ItemList, ref ReplyItemList RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] ref OPCError[] Errors) {
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Read", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        public ReplyBase Read(RequestOptions Options, ReadRequestItemList ItemList, out ReplyItemList RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] out OPCError[] Errors) {
             // RItemList and Errors are not sent. They are filled only from results[1] and
             // results[2].
             object[] results = this.Invoke("Read", new object[] {
@@ -94,7 +94,7 @@ namespace AutoPoll.xmldasrv {
                         ItemList}, callback, asyncState);
         }
         
-        public ReplyBase EndRead(System.IAsyncResult asyncResult, ref ReplyItemList RItemList, ref OPCError[] Errors) {
+        public ReplyBase EndRead(System.IAsyncResult asyncResult, out ReplyItemList RItemList, out OPCError[] Errors) {
             object[] results = this.EndInvoke(asyncResult);
             RItemList = ((ReplyItemList)(results[1]));
             Errors = ((OPCError[])(results[2]));
@@ -105,8 +105,8 @@ namespace AutoPoll.xmldasrv {
         /// ReturnValuesOnReply is a bool attribute with no DefaultValue, so it is always written,
         /// even when false.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Write", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
-        public ReplyBase Write(RequestOptions Options, WriteRequestItemList ItemList, [System.Xml.Serialization.XmlAttributeAttribute()] bool ReturnValuesOnReply, ref ReplyItemList RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] ref OPCError[] Errors) {
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Write", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        public ReplyBase Write(RequestOptions Options, WriteRequestItemList ItemList, [System.Xml.Serialization.XmlAttributeAttribute()] bool ReturnValuesOnReply, out ReplyItemList RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] out OPCError[] Errors) {
             // The order in this array must match the parameter order of the signature. The
             // serializer pairs values and members by position, not by name.
             object[] results = this.Invoke("Write", new object[] {
@@ -125,7 +125,7 @@ namespace AutoPoll.xmldasrv {
                         ReturnValuesOnReply}, callback, asyncState);
         }
         
-        public ReplyBase EndWrite(System.IAsyncResult asyncResult, ref ReplyItemList RItemList, ref OPCError[] Errors) {
+        public ReplyBase EndWrite(System.IAsyncResult asyncResult, out ReplyItemList RItemList, out OPCError[] Errors) {
             object[] results = this.EndInvoke(asyncResult);
             RItemList = ((ReplyItemList)(results[1]));
             Errors = ((OPCError[])(results[2]));
@@ -136,8 +136,8 @@ namespace AutoPoll.xmldasrv {
         /// SubscriptionPingRate defaults to 0. Because of the DefaultValue, a value of 0 is left
         /// out of the request rather than sent.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Subscribe", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
-        public ReplyBase Subscribe(RequestOptions Options, SubscribeRequestItemList ItemList, [System.Xml.Serialization.XmlAttributeAttribute()] bool ReturnValuesOnReply, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(int), "0")] int SubscriptionPingRate, ref SubscribeReplyItemList RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] ref OPCError[] Errors, [System.Xml.Serialization.XmlAttributeAttribute()] ref string ServerSubHandle) {
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Subscribe", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        public ReplyBase Subscribe(RequestOptions Options, SubscribeRequestItemList ItemList, [System.Xml.Serialization.XmlAttributeAttribute()] bool ReturnValuesOnReply, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(int), "0")] int SubscriptionPingRate, out SubscribeReplyItemList RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] out OPCError[] Errors, [System.Xml.Serialization.XmlAttributeAttribute()] out string ServerSubHandle) {
             // ServerSubHandle is not in the request. It comes back in results[3] and is the handle
             // later passed to SubscriptionPolledRefresh and SubscriptionCancel.
             object[] results = this.Invoke("Subscribe", new object[] {
@@ -161,7 +161,7 @@ namespace AutoPoll.xmldasrv {
                         SubscriptionPingRate}, callback, asyncState);
         }
         
-        public ReplyBase EndSubscribe(System.IAsyncResult asyncResult, ref SubscribeReplyItemList RItemList, ref OPCError[] Errors, ref string ServerSubHandle) {
+        public ReplyBase EndSubscribe(System.IAsyncResult asyncResult, out SubscribeReplyItemList RItemList, out OPCError[] Errors, out string ServerSubHandle) {
             object[] results = this.EndInvoke(asyncResult);
             RItemList = ((SubscribeReplyItemList)(results[1]));
             Errors = ((OPCError[])(results[2]));
@@ -174,8 +174,8 @@ namespace AutoPoll.xmldasrv {
         /// when it is true, so a DateTime left at its default value is not sent unless the flag is
         /// set.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionPolledRefresh", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
-        public ReplyBase SubscriptionPolledRefresh(RequestOptions Options, [System.Xml.Serialization.XmlElementAttribute("ServerSubHandles")] string[] ServerSubHandles, [System.Xml.Serialization.XmlAttributeAttribute()] System.DateTime HoldTime, [System.Xml.Serialization.XmlIgnoreAttribute()] [System.Xml.Serialization.XmlAttributeAttribute()] bool HoldTimeSpecified, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(int), "0")] int WaitTime, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnAllItems, [System.Xml.Serialization.XmlElementAttribute("InvalidServerSubHandles")] ref string[] InvalidServerSubHandles, [System.Xml.Serialization.XmlElementAttribute("RItemList")] ref SubscribePolledRefreshReplyItemList[] RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] ref OPCError[] Errors, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] ref bool DataBufferOverflow) {
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionPolledRefresh", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        public ReplyBase SubscriptionPolledRefresh(RequestOptions Options, [System.Xml.Serialization.XmlElementAttribute("ServerSubHandles")] string[] ServerSubHandles, [System.Xml.Serialization.XmlAttributeAttribute()] System.DateTime HoldTime, [System.Xml.Serialization.XmlIgnoreAttribute()] [System.Xml.Serialization.XmlAttributeAttribute()] bool HoldTimeSpecified, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(int), "0")] int WaitTime, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnAllItems, [System.Xml.Serialization.XmlElementAttribute("InvalidServerSubHandles")] out string[] InvalidServerSubHandles, [System.Xml.Serialization.XmlElementAttribute("RItemList")] out SubscribePolledRefreshReplyItemList[] RItemList, [System.Xml.Serialization.XmlElementAttribute("Errors")] out OPCError[] Errors, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] out bool DataBufferOverflow) {
             // The request array has six entries, HoldTimeSpecified included. The flag is
             // positional here too and is never serialized as its own attribute.
             object[] results = this.Invoke("SubscriptionPolledRefresh", new object[] {
@@ -209,7 +209,7 @@ namespace AutoPoll.xmldasrv {
         /// <summary>
         /// The results indices match SubscriptionPolledRefresh. Change both together.
         /// </summary>
-        public ReplyBase EndSubscriptionPolledRefresh(System.IAsyncResult asyncResult, ref string[] InvalidServerSubHandles, ref SubscribePolledRefreshReplyItemList[] RItemList, ref OPCError[] Errors, ref bool DataBufferOverflow) {
+        public ReplyBase EndSubscriptionPolledRefresh(System.IAsyncResult asyncResult, out string[] InvalidServerSubHandles, out SubscribePolledRefreshReplyItemList[] RItemList, out OPCError[] Errors, out bool DataBufferOverflow) {
             object[] results = this.EndInvoke(asyncResult);
             InvalidServerSubHandles = ((string[])(results[1]));
             RItemList = ((SubscribePolledRefreshReplyItemList[])(results[2]));
@@ -222,7 +222,7 @@ namespace AutoPoll.xmldasrv {
         /// The reply has no ReplyBase, so results[0] is the echoed ClientRequestHandle, not a
         /// status object.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionCancel", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionCancel", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public void SubscriptionCancel([System.Xml.Serialization.XmlAttributeAttribute()] string ServerSubHandle, [System.Xml.Serialization.XmlAttributeAttribute()] ref string ClientRequestHandle) {
             object[] results = this.Invoke("SubscriptionCancel", new object[] {
                         ServerSubHandle,
@@ -250,8 +250,8 @@ namespace AutoPoll.xmldasrv {
         /// ContinuationPoint is sent and also returned. Passing the value from a previous reply
         /// continues that browse, while null starts from ItemPath and ItemName.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Browse", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
-        public ReplyBase Browse([System.Xml.Serialization.XmlElementAttribute("PropertyNames")] System.Xml.XmlQualifiedName[] PropertyNames, [System.Xml.Serialization.XmlAttributeAttribute()] string LocaleID, [System.Xml.Serialization.XmlAttributeAttribute()] string ClientRequestHandle, [System.Xml.Serialization.XmlAttributeAttribute()] string ItemPath, [System.Xml.Serialization.XmlAttributeAttribute()] string ItemName, [System.Xml.Serialization.XmlAttributeAttribute()] ref string ContinuationPoint, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(int), "0")] int MaxElementsReturned, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(browseFilter), "0")] browseFilter BrowseFilter, [System.Xml.Serialization.XmlAttributeAttribute()] string ElementNameFilter, [System.Xml.Serialization.XmlAttributeAttribute()] string VendorFilter, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnAllProperties, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnPropertyValues, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnErrorText, [System.Xml.Serialization.XmlElementAttribute("Elements")] ref BrowseElement[] Elements, [System.Xml.Serialization.XmlElementAttribute("Errors")] ref OPCError[] Errors, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] ref bool MoreElements) {
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Browse", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        public ReplyBase Browse([System.Xml.Serialization.XmlElementAttribute("PropertyNames")] System.Xml.XmlQualifiedName[] PropertyNames, [System.Xml.Serialization.XmlAttributeAttribute()] string LocaleID, [System.Xml.Serialization.XmlAttributeAttribute()] string ClientRequestHandle, [System.Xml.Serialization.XmlAttributeAttribute()] string ItemPath, [System.Xml.Serialization.XmlAttributeAttribute()] string ItemName, [System.Xml.Serialization.XmlAttributeAttribute()] ref string ContinuationPoint, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(int), "0")] int MaxElementsReturned, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(typeof(browseFilter), "0")] browseFilter BrowseFilter, [System.Xml.Serialization.XmlAttributeAttribute()] string ElementNameFilter, [System.Xml.Serialization.XmlAttributeAttribute()] string VendorFilter, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnAllProperties, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnPropertyValues, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnErrorText, [System.Xml.Serialization.XmlElementAttribute("Elements")] out BrowseElement[] Elements, [System.Xml.Serialization.XmlElementAttribute("Errors")] out OPCError[] Errors, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] out bool MoreElements) {
             // The thirteen request values must stay in signature order. Elements, Errors and
             // MoreElements are reply-only and are not included.
             object[] results = this.Invoke("Browse", new object[] {
@@ -301,7 +301,7 @@ namespace AutoPoll.xmldasrv {
         /// The indices match Browse: 1 is the continuation point, 2 the elements, 3 the errors and
         /// 4 the more-elements flag.
         /// </summary>
-        public ReplyBase EndBrowse(System.IAsyncResult asyncResult, ref string ContinuationPoint, ref BrowseElement[] Elements, ref OPCError[] Errors, ref bool MoreElements) {
+        public ReplyBase EndBrowse(System.IAsyncResult asyncResult, ref string ContinuationPoint, out BrowseElement[] Elements, out OPCError[] Errors, out bool MoreElements) {
             object[] results = this.EndInvoke(asyncResult);
             ContinuationPoint = ((string)(results[1]));
             Elements = ((BrowseElement[])(results[2]));
@@ -314,8 +314,8 @@ namespace AutoPoll.xmldasrv {
         /// ItemIDs and PropertyNames become repeated elements. A null array sends no elements of
         /// that name.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetProperties", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Bare)]
-        public ReplyBase GetProperties([System.Xml.Serialization.XmlElementAttribute("ItemIDs")] ItemIdentifier[] ItemIDs, [System.Xml.Serialization.XmlElementAttribute("PropertyNames")] System.Xml.XmlQualifiedName[] PropertyNames, [System.Xml.Serialization.XmlAttributeAttribute()] string LocaleID, [System.Xml.Serialization.XmlAttributeAttribute()] string ClientRequestHandle, [System.Xml.Serialization.XmlAttributeAttribute()] string ItemPath, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnAllProperties, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnPropertyValues, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnErrorText, [System.Xml.Serialization.XmlElementAttribute("PropertyLists")] ref PropertyReplyList[] PropertyLists, [System.Xml.Serialization.XmlElementAttribute("Errors")] ref OPCError[] Errors) {
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetProperties", RequestNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace="http://opcfoundation.org/webservices/XMLDA/1.0/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        public ReplyBase GetProperties([System.Xml.Serialization.XmlElementAttribute("ItemIDs")] ItemIdentifier[] ItemIDs, [System.Xml.Serialization.XmlElementAttribute("PropertyNames")] System.Xml.XmlQualifiedName[] PropertyNames, [System.Xml.Serialization.XmlAttributeAttribute()] string LocaleID, [System.Xml.Serialization.XmlAttributeAttribute()] string ClientRequestHandle, [System.Xml.Serialization.XmlAttributeAttribute()] string ItemPath, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnAllProperties, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnPropertyValues, [System.Xml.Serialization.XmlAttributeAttribute()] [System.ComponentModel.DefaultValueAttribute(false)] bool ReturnErrorText, [System.Xml.Serialization.XmlElementAttribute("PropertyLists")] out PropertyReplyList[] PropertyLists, [System.Xml.Serialization.XmlElementAttribute("Errors")] out OPCError[] Errors) {
             // ItemPath applies as a default to the items in ItemIDs. The three bool flags are
             // dropped from the request when false.
             object[] results = this.Invoke("GetProperties", new object[] {
@@ -348,7 +348,7 @@ namespace AutoPoll.xmldasrv {
         /// <summary>
         /// The indices match GetProperties.
         /// </summary>
-        public ReplyBase EndGetProperties(System.IAsyncResult asyncResult, ref PropertyReplyList[] PropertyLists, ref OPCError[] Errors) {
+        public ReplyBase EndGetProperties(System.IAsyncResult asyncResult, out PropertyReplyList[] PropertyLists, out OPCError[] Errors) {
             object[] results = this.EndInvoke(asyncResult);
             PropertyLists = ((PropertyReplyList[])(results[1]));
             Errors = ((OPCError[])(results[2]));

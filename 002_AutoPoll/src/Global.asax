@@ -1,0 +1,1 @@
+<%@ Application Inherits="AutoPoll.Global" %>

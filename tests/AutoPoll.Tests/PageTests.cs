@@ -1,0 +1,99 @@
+using System;
+using System.Threading;
+using TestSupport;
+using Xunit;
+
+namespace AutoPoll.Tests
+{
+    public sealed class PageHostFixture : IDisposable
+    {
+        public readonly PageHost Page = new PageHost("002_AutoPoll/src");
+        public void Dispose() { Page.Dispose(); }
+    }
+
+    /// <summary>The page in its host, against the stand-in server.</summary>
+    public class PageTests : IClassFixture<PageHostFixture>
+    {
+        readonly PageHost page;
+
+        public PageTests(PageHostFixture fixture)
+        {
+            page = fixture.Page;
+            page.NewSession();
+        }
+
+        void AssertValues(string n)
+        {
+            Assert.Matches(@"^-?[0-9.]+(<br>-?[0-9.]+)*$", page.Label("Item" + n + "Value"));
+            Assert.StartsWith("good", page.Label("Item" + n + "Quality"));
+            Assert.NotEqual("", page.Label("Item" + n + "Timestamp"));
+        }
+
+        [Fact]
+        public void FirstLoadSubscribesAndShowsValues_RefreshShowsTheBufferedChanges()
+        {
+            using (StandIn server = new StandIn())
+            {
+                page.Get();
+                page.Refresh("ServerId", server.Url);
+                Assert.Equal("SimulatedData.Ramp", page.Label("Item1Name"));
+                Assert.Equal("SimulatedData.Random", page.Label("Item2Name"));
+                Assert.Equal("SimulatedData.Sine", page.Label("Item3Name"));
+                Assert.Equal("", page.Label("ErrText"));
+                for (int n = 1; n <= 3; n++) AssertValues(n.ToString());
+                string first = page.Label("Item1Value");
+
+                Thread.Sleep(2600);
+                page.Refresh();
+                Assert.Equal("", page.Label("ErrText"));
+                string[] ramp = page.Label("Item1Value").Split(new[] { "<br>" }, StringSplitOptions.None);
+                Assert.True(ramp.Length >= 2, page.Label("Item1Value"));
+                Assert.True(double.Parse(ramp[ramp.Length - 1]) > double.Parse(first));
+                Assert.Equal(ramp.Length, page.Label("Item1Quality").Split(new[] { "<br>" }, StringSplitOptions.None).Length);
+                AssertValues("1");
+            }
+        }
+
+        [Fact]
+        public void RefreshSubscribesAgainWhenTheServerNoLongerKnowsTheHandle()
+        {
+            string url;
+            using (StandIn first = new StandIn())
+            {
+                page.Get();
+                page.Refresh("ServerId", url = first.Url);
+                page.Refresh();
+                AssertValues("1");
+            }
+            using (StandIn second = new StandIn())
+            {
+                page.Refresh("ServerId", second.Url);
+                Assert.Equal("", page.Label("ErrText"));
+                Thread.Sleep(1200);
+                page.Refresh();
+                Assert.Equal("", page.Label("ErrText"));
+                AssertValues("1");
+            }
+        }
+
+        [Fact]
+        public void AServerThatDoesNotAnswerPutsTheErrorInErrText()
+        {
+            page.Get();
+            page.Refresh("ServerId", "http://localhost:" + StandIn.FreePort() + "/OpcDaGateway.asmx");
+            Assert.NotEqual("", page.Label("ErrText"));
+            Assert.Equal("", page.Label("Item1Value"));
+        }
+
+        [Fact]
+        public void AutoPollKeepsTheBoxAndRateAndSchedulesThePostBack()
+        {
+            page.Get();
+            Assert.DoesNotContain("checked=\"checked\"", page.Html);
+            page.Refresh("chkAutoPoll", "on", "tbPollRate", "1500");
+            Assert.Contains("id=\"chkAutoPoll\" type=\"checkbox\" name=\"chkAutoPoll\" checked=\"checked\"", page.Html);
+            Assert.Equal("1500", page.Field("tbPollRate"));
+            Assert.Contains("getElementById(\"btnRefresh\").click(); }, rate)", page.Html);
+        }
+    }
+}
