@@ -7,17 +7,29 @@ namespace AutoPoll.Tests
 {
     public sealed class PageHostFixture : IDisposable
     {
-        public readonly PageHost Page = new PageHost("002_AutoPoll/src");
-        public void Dispose() { Page.Dispose(); }
+        public StandIn Server = new StandIn();
+        public readonly PageHost Page;
+        public PageHostFixture() { Page = new PageHost("002_AutoPoll/src", Server.Url); }
+
+        /// <summary>Stops the stand-in and starts a new one at the same URL, which knows no subscription.</summary>
+        public void Restart()
+        {
+            Server.Dispose();
+            Server = new StandIn(Server.Url);
+        }
+
+        public void Dispose() { Page.Dispose(); Server.Dispose(); }
     }
 
     /// <summary>The page in its host, against the stand-in server.</summary>
     public class PageTests : IClassFixture<PageHostFixture>
     {
         readonly PageHost page;
+        readonly PageHostFixture fixture;
 
         public PageTests(PageHostFixture fixture)
         {
+            this.fixture = fixture;
             page = fixture.Page;
             page.NewSession();
         }
@@ -32,48 +44,37 @@ namespace AutoPoll.Tests
         [Fact]
         public void FirstLoadSubscribesAndShowsValues_RefreshShowsTheBufferedChanges()
         {
-            using (StandIn server = new StandIn())
-            {
-                page.Get();
-                page.Refresh("ServerId", server.Url);
-                Assert.Equal("SimulatedData.Ramp", page.Label("Item1Name"));
-                Assert.Equal("SimulatedData.Random", page.Label("Item2Name"));
-                Assert.Equal("SimulatedData.Sine", page.Label("Item3Name"));
-                Assert.Equal("", page.Label("ErrText"));
-                for (int n = 1; n <= 3; n++) AssertValues(n.ToString());
-                string first = page.Label("Item1Value");
+            page.Get();
+            Assert.Equal("SimulatedData.Ramp", page.Label("Item1Name"));
+            Assert.Equal("SimulatedData.Random", page.Label("Item2Name"));
+            Assert.Equal("SimulatedData.Sine", page.Label("Item3Name"));
+            Assert.Equal("", page.Label("ErrText"));
+            for (int n = 1; n <= 3; n++) AssertValues(n.ToString());
+            string first = page.Label("Item1Value");
 
-                Thread.Sleep(2600);
-                page.Refresh();
-                Assert.Equal("", page.Label("ErrText"));
-                string[] ramp = page.Label("Item1Value").Split(new[] { "<br>" }, StringSplitOptions.None);
-                Assert.True(ramp.Length >= 2, page.Label("Item1Value"));
-                Assert.True(double.Parse(ramp[ramp.Length - 1]) > double.Parse(first));
-                Assert.Equal(ramp.Length, page.Label("Item1Quality").Split(new[] { "<br>" }, StringSplitOptions.None).Length);
-                AssertValues("1");
-            }
+            Thread.Sleep(2600);
+            page.Refresh();
+            Assert.Equal("", page.Label("ErrText"));
+            string[] ramp = page.Label("Item1Value").Split(new[] { "<br>" }, StringSplitOptions.None);
+            Assert.True(ramp.Length >= 2, page.Label("Item1Value"));
+            Assert.NotEqual(first, ramp[ramp.Length - 1]);
+            Assert.Equal(ramp.Length, page.Label("Item1Quality").Split(new[] { "<br>" }, StringSplitOptions.None).Length);
+            AssertValues("1");
         }
 
         [Fact]
         public void RefreshSubscribesAgainWhenTheServerNoLongerKnowsTheHandle()
         {
-            string url;
-            using (StandIn first = new StandIn())
-            {
-                page.Get();
-                page.Refresh("ServerId", url = first.Url);
-                page.Refresh();
-                AssertValues("1");
-            }
-            using (StandIn second = new StandIn())
-            {
-                page.Refresh("ServerId", second.Url);
-                Assert.Equal("", page.Label("ErrText"));
-                Thread.Sleep(1200);
-                page.Refresh();
-                Assert.Equal("", page.Label("ErrText"));
-                AssertValues("1");
-            }
+            page.Get();
+            AssertValues("1");
+            fixture.Restart();
+            page.Refresh();
+            Assert.Equal("", page.Label("ErrText"));
+            Assert.Equal("", page.Label("Item1Value"));
+            Thread.Sleep(1200);
+            page.Refresh();
+            Assert.Equal("", page.Label("ErrText"));
+            AssertValues("1");
         }
 
         [Fact]

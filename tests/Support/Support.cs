@@ -18,9 +18,9 @@ namespace TestSupport
         public readonly string Url;
         readonly Process process;
 
-        public StandIn()
+        public StandIn(string url = null)
         {
-            Url = "http://localhost:" + FreePort() + "/OpcDaGateway.asmx";
+            Url = url ?? "http://localhost:" + FreePort() + "/OpcDaGateway.asmx";
             process = Start("mono", Path.Combine(Root, "stubs/OpcXmlDaServer/bin/Debug/net48/OpcXmlDaServer.exe") + " " + Url);
             if (!process.StandardOutput.ReadLine().Contains("listening"))
                 throw new InvalidOperationException("the stand-in server did not start");
@@ -64,7 +64,10 @@ namespace TestSupport
         }
     }
 
-    /// <summary>A page folder served by tools/serve-page.sh, with one browser session.</summary>
+    /// <summary>
+    /// A copy of a page folder, its ServerId pointed at the given server, served by
+    /// tools/serve-page.sh, with one browser session.
+    /// </summary>
     public sealed class PageHost : IDisposable
     {
         public readonly string Url;
@@ -72,11 +75,17 @@ namespace TestSupport
         CookieContainer cookies = new CookieContainer();
         public string Html;
 
-        public PageHost(string folder)
+        public PageHost(string folder, string serverUrl)
         {
+            string source = Path.Combine(StandIn.Root, folder), copy = Path.Combine(Path.GetTempPath(), "page-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(Path.Combine(copy, "bin"));
+            foreach (string f in Directory.GetFiles(source).Concat(Directory.GetFiles(Path.Combine(source, "bin"))))
+                File.Copy(f, copy + f.Substring(source.Length));
+            string aspx = Path.Combine(copy, "WebForm1.aspx");
+            File.WriteAllText(aspx, File.ReadAllText(aspx).Replace("http://localhost:8087/OpcDaGateway.asmx", serverUrl));
             int port = StandIn.FreePort();
             Url = "http://127.0.0.1:" + port + "/WebForm1.aspx";
-            process = StandIn.Start("bash", Path.Combine(StandIn.Root, "tools/serve-page.sh") + " " + Path.Combine(StandIn.Root, folder) + " " + port);
+            process = StandIn.Start("bash", Path.Combine(StandIn.Root, "tools/serve-page.sh") + " " + copy + " " + port);
             for (int i = 0; i < 100; i++)
             {
                 try { new TcpClient("127.0.0.1", port).Close(); return; }

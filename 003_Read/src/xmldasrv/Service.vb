@@ -44,7 +44,7 @@ Namespace xmldasrv
         End Sub
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetStatus", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetStatus", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Function GetStatus(<System.Xml.Serialization.XmlAttributeAttribute()> ByVal LocaleID As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ClientRequestHandle As String, ByRef Status As ServerStatus) As ReplyBase
             ' Invoke returns the reply parts in declaration order. Index 0 is the function's
             ' return value, followed by each ByRef output parameter in the order it appears in the
@@ -70,7 +70,7 @@ Namespace xmldasrv
         End Function
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Read", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Read", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Function Read(ByVal Options As RequestOptions, ByVal ItemList As ReadRequestItemList, ByRef RItemList As ReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors")> ByRef Errors() As OPCError) As ReplyBase
             ' Errors is bound to repeated Errors elements with no wrapping element, so each
             ' OPCError arrives as a sibling element of the reply.
@@ -94,7 +94,7 @@ Namespace xmldasrv
         End Function
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Write", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Write", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Function Write(ByVal Options As RequestOptions, ByVal ItemList As WriteRequestItemList, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ReturnValuesOnReply As Boolean, ByRef RItemList As ReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors")> ByRef Errors() As OPCError) As ReplyBase
             ' ReturnValuesOnReply has no DefaultValue, so it is always sent, including when it is
             ' False.
@@ -118,7 +118,7 @@ Namespace xmldasrv
         End Function
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Subscribe", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Subscribe", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Function Subscribe(ByVal Options As RequestOptions, ByVal ItemList As SubscribeRequestItemList, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ReturnValuesOnReply As Boolean, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(0)> ByVal SubscriptionPingRate As Integer, ByRef RItemList As SubscribeReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors")> ByRef Errors() As OPCError, <System.Xml.Serialization.XmlAttributeAttribute()> ByRef ServerSubHandle As String) As ReplyBase
             ' SubscriptionPingRate of 0 matches its DefaultValue and is omitted from the request.
             ' In SubscribeRequestItem, Deadband, RequestedSamplingRate and EnableBuffering are
@@ -148,7 +148,7 @@ Namespace xmldasrv
         End Function
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionPolledRefresh", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionPolledRefresh", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Function SubscriptionPolledRefresh(ByVal Options As RequestOptions, <System.Xml.Serialization.XmlElementAttribute("ServerSubHandles")> ByVal ServerSubHandles() As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal HoldTime As Date, <System.Xml.Serialization.XmlIgnoreAttribute(), System.Xml.Serialization.XmlAttributeAttribute()> ByVal HoldTimeSpecified As Boolean, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(0)> ByVal WaitTime As Integer, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByVal ReturnAllItems As Boolean, <System.Xml.Serialization.XmlElementAttribute("InvalidServerSubHandles")> ByRef InvalidServerSubHandles() As String, <System.Xml.Serialization.XmlElementAttribute("RItemList")> ByRef RItemList() As SubscribePolledRefreshReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors")> ByRef Errors() As OPCError, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByRef DataBufferOverflow As Boolean) As ReplyBase
             ' HoldTimeSpecified is never written to the message. The serializer uses it to decide
             ' whether the HoldTime attribute is sent, so with HoldTimeSpecified False the HoldTime
@@ -181,7 +181,7 @@ Namespace xmldasrv
         End Function
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionCancel", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/SubscriptionCancel", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Sub SubscriptionCancel(<System.Xml.Serialization.XmlAttributeAttribute()> ByVal ServerSubHandle As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByRef ClientRequestHandle As String)
             ' This is a Sub with no return value, so index 0 is the returned ClientRequestHandle
             ' rather than a ReplyBase. Casting it to ReplyBase, as the other methods do with index
@@ -203,7 +203,7 @@ Namespace xmldasrv
         End Sub
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Browse", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/Browse", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Function Browse(<System.Xml.Serialization.XmlElementAttribute("PropertyNames")> ByVal PropertyNames() As XmlQualifiedName, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal LocaleID As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ClientRequestHandle As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ItemPath As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ItemName As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByRef ContinuationPoint As String, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(0)> ByVal MaxElementsReturned As Integer, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(browseFilter.all)> ByVal BrowseFilter As browseFilter, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ElementNameFilter As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal VendorFilter As String, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByVal ReturnAllProperties As Boolean, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByVal ReturnPropertyValues As Boolean, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByVal ReturnErrorText As Boolean, <System.Xml.Serialization.XmlElementAttribute("Elements")> ByRef Elements() As BrowseElement, <System.Xml.Serialization.XmlElementAttribute("Errors")> ByRef Errors() As OPCError, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByRef MoreElements As Boolean) As ReplyBase
             ' ContinuationPoint is ByRef: it is sent with the request and then replaced by the
             ' server's value. While MoreElements is True, passing the returned ContinuationPoint
@@ -238,7 +238,7 @@ Namespace xmldasrv
         End Function
 
         '''<remarks/>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetProperties", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)> _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/XMLDA/1.0/GetProperties", RequestNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", ResponseNamespace:="http://opcfoundation.org/webservices/XMLDA/1.0/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
         Public Function GetProperties(<System.Xml.Serialization.XmlElementAttribute("ItemIDs")> ByVal ItemIDs() As ItemIdentifier, <System.Xml.Serialization.XmlElementAttribute("PropertyNames")> ByVal PropertyNames() As XmlQualifiedName, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal LocaleID As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ClientRequestHandle As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ItemPath As String, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByVal ReturnAllProperties As Boolean, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByVal ReturnPropertyValues As Boolean, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(False)> ByVal ReturnErrorText As Boolean, <System.Xml.Serialization.XmlElementAttribute("PropertyLists")> ByRef PropertyLists() As PropertyReplyList, <System.Xml.Serialization.XmlElementAttribute("Errors")> ByRef Errors() As OPCError) As ReplyBase
             ' ItemIDs and PropertyNames go out as repeated elements without a wrapper. Results 1
             ' and 2 follow the ByRef order PropertyLists, Errors.

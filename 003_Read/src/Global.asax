@@ -1,0 +1,1 @@
+<%@ Application Inherits="Read.Global" %>
