@@ -69,6 +69,21 @@ Namespace WebReference1
     End Class
 
     <System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://opcfoundation.org/webservices/OPCDA/")> _
+    Public Class ReadRequestItemList
+        Inherits ItemRequestSpec
+
+        <System.Xml.Serialization.XmlElementAttribute("Items")> _
+        Public Items() As ReadRequestItem
+    End Class
+
+    <System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://opcfoundation.org/webservices/OPCDA/")> _
+    Public Class PropertyReplyList
+
+        <System.Xml.Serialization.XmlElementAttribute("Properties")> _
+        Public Properties() As ItemProperty
+    End Class
+
+    <System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://opcfoundation.org/webservices/OPCDA/")> _
     Public Class ReadRequestItem
         Inherits RequestItem
 

@@ -25,20 +25,26 @@ Namespace WebReference1
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         
         ''' <summary>
-        ''' Every call goes to whatever Url holds when it is made. To reach another endpoint, set
-        ''' Url after construction.
+        ''' Url comes from the appSettings entry OpcXmlSimpleClient.WebReference1.OpcXmlDaSrv when the
+        ''' program's config has one. Every call goes to whatever Url holds when it is made. To reach
+        ''' another endpoint, set Url after construction.
         ''' </summary>
         Public Sub New()
             MyBase.New
-            Me.Url = "http://203.0.113.10/KEP_Sim/OpcDaGateway.asmx"
+            Dim urlSetting As String = System.Configuration.ConfigurationManager.AppSettings("OpcXmlSimpleClient.WebReference1.OpcXmlDaSrv")
+            If (Not (urlSetting) Is Nothing) Then
+                Me.Url = urlSetting
+            Else
+                Me.Url = "http://203.0.113.10/KEP_Sim/OpcDaGateway.asmx"
+            End If
         End Sub
         
         ''' <summary>
-        ''' Bare parameter style with literal use maps each parameter to its own part of the message
-        ''' body. Parameters marked XmlAttribute travel as attributes, and the rest travel as
-        ''' elements.
+        ''' Wrapped parameter style with literal use puts every parameter inside the operation's
+        ''' element in the message body. Parameters marked XmlAttribute travel as attributes of it,
+        ''' and the rest travel as its child elements.
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/GetProperties", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/GetProperties", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function GetProperties(<System.Xml.Serialization.XmlElementAttribute("ItemIDs")> ByVal ItemIDs() As ItemIdentifier, <System.Xml.Serialization.XmlElementAttribute("PropertyNames")> ByVal PropertyNames() As System.Xml.XmlQualifiedName, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal LocaleID As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ClientRequestHandle As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal RequestTimeout As Date, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ItemPath As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ReturnAllProperties As Boolean, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ReturnPropertyValues As Boolean, <System.Xml.Serialization.XmlElementAttribute("PropertyList", IsNullable:=true)> ByRef PropertyList() As PropertyReplyList, <System.Xml.Serialization.XmlElementAttribute("Errors", IsNullable:=true)> ByRef Errors() As OPCError) As ReplyBase
             ' Invoke returns the function result at index 0 and then the ByRef outputs in
             ' declaration order. Here results(1) is PropertyList and results(2) is Errors. The
@@ -69,7 +75,7 @@ Namespace WebReference1
         ''' such as "PT10S" for ten seconds. Because of DefaultValue(false), ReturnValuesOnReply is
         ''' left out of the message when it is False. ServerSubHandle is an output only.
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/Subscribe", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/Subscribe", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function Subscribe(<System.Xml.Serialization.XmlElementAttribute(IsNullable:=true)> ByVal Options As RequestOptions, <System.Xml.Serialization.XmlElementAttribute("ItemList")> ByVal ItemList() As SubscribeRequestItemList, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(false)> ByVal ReturnValuesOnReply As Boolean, <System.Xml.Serialization.XmlAttributeAttribute(DataType:="duration")> ByVal SubscriptionPingRate As String, <System.Xml.Serialization.XmlElementAttribute("RItemList", IsNullable:=true)> ByRef RItemList() As SubscribeReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors", IsNullable:=true)> ByRef Errors() As OPCError, <System.Xml.Serialization.XmlAttributeAttribute()> ByRef ServerSubHandle As String) As ReplyBase
             Dim results() As Object = Me.Invoke("Subscribe", New Object() {Options, ItemList, ReturnValuesOnReply, SubscriptionPingRate})
             RItemList = CType(results(1),SubscribeReplyItemList())
@@ -97,7 +103,7 @@ Namespace WebReference1
         ''' sent as an attribute. ReturnAllItems is omitted from the message when False. Four
         ''' outputs come back, so results runs from index 0 to 4.
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/SubscriptionPolledRefresh", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/SubscriptionPolledRefresh", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function SubscriptionPolledRefresh(<System.Xml.Serialization.XmlElementAttribute(IsNullable:=true)> ByVal Options As RequestOptions, <System.Xml.Serialization.XmlElementAttribute("ServerSubHandles")> ByVal ServerSubHandles() As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal Holdtime As Date, <System.Xml.Serialization.XmlAttributeAttribute(DataType:="duration")> ByVal Waittime As String, <System.Xml.Serialization.XmlAttributeAttribute(), System.ComponentModel.DefaultValueAttribute(false)> ByVal ReturnAllItems As Boolean, <System.Xml.Serialization.XmlElementAttribute("InvalidServerSubHandles")> ByRef InvalidServerSubHandles() As String, <System.Xml.Serialization.XmlElementAttribute("RItemList", IsNullable:=true)> ByRef RItemList() As ReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors", IsNullable:=true)> ByRef Errors() As OPCError, <System.Xml.Serialization.XmlAttributeAttribute()> ByRef DataBufferOverflow As Boolean) As ReplyBase
             Dim results() As Object = Me.Invoke("SubscriptionPolledRefresh", New Object() {Options, ServerSubHandles, Holdtime, Waittime, ReturnAllItems})
             InvalidServerSubHandles = CType(results(1),String())
@@ -126,7 +132,7 @@ Namespace WebReference1
         ''' ClientRequestHandle is both sent and overwritten. As a Sub with no return value, its
         ''' only output sits at results(0), not results(1).
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/SubscriptionCancel", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://opcfoundation.org/webservices/OPCDA/SubscriptionCancel", RequestNamespace:="http://opcfoundation.org/webservices/OPCDA/", ResponseNamespace:="http://opcfoundation.org/webservices/OPCDA/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Sub SubscriptionCancel(<System.Xml.Serialization.XmlAttributeAttribute()> ByVal ServerSubHandle As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByRef ClientRequestHandle As String)
             Dim results() As Object = Me.Invoke("SubscriptionCancel", New Object() {ServerSubHandle, ClientRequestHandle})
             ClientRequestHandle = CType(results(0),String)
@@ -145,7 +151,7 @@ Namespace WebReference1
         ''' Neither input has a serialization attribute, so both LocaleID and ClientRequestHandle go
         ''' out as plain elements. Status is an output only.
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetStatus", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetStatus", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function GetStatus(ByVal LocaleID As String, ByVal ClientRequestHandle As String, ByRef Status As ServerStatus) As ReplyBase
             Dim results() As Object = Me.Invoke("GetStatus", New Object() {LocaleID, ClientRequestHandle})
             Status = CType(results(1),ServerStatus)
@@ -167,7 +173,7 @@ Namespace WebReference1
         ''' reply. A caller can pass it straight into the next Browse call. HasChildrenMask and
         ''' IsItemMask use the tristate type and are sent as attributes.
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Browse", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Browse", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function Browse(ByVal LocaleID As String, ByVal ItemPath As String, <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true)> ByVal ItemName As String, <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true)> ByRef ContinuationPoint As String, <System.Xml.Serialization.XmlElementAttribute("PropertyNames")> ByVal PropertyNames() As System.Xml.XmlQualifiedName, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ClientRequestHandle As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal RequestTimeout As Date, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal MaxElementsReturned As Integer, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal HasChildrenMask As tristate, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal IsItemMask As tristate, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ElementNameFilter As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal VendorFilter As String, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ReturnAllProperties As Boolean, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ReturnPropertyValues As Boolean, <System.Xml.Serialization.XmlElementAttribute("Element", IsNullable:=true)> ByRef Element() As BrowseElement, <System.Xml.Serialization.XmlElementAttribute("Errors", IsNullable:=true)> ByRef Errors() As OPCError, <System.Xml.Serialization.XmlAttributeAttribute()> ByRef MoreElements As Boolean) As ReplyBase
             ' The entries of this array must follow the order of the input parameters in the
             ' signature. Reordering the signature without changing this array sends values under
@@ -197,7 +203,7 @@ Namespace WebReference1
         ''' ItemValues and Errors are outputs only, and whatever they held before the call is
         ''' overwritten. When Options is Nothing, it is sent as a nil element because of IsNullable.
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Read", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Read", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function Read(<System.Xml.Serialization.XmlElementAttribute(IsNullable:=true)> ByVal Options As RequestOptions, <System.Xml.Serialization.XmlElementAttribute("ItemList")> ByVal ItemList() As ReadRequestItemList, <System.Xml.Serialization.XmlElementAttribute("ItemValues", IsNullable:=true)> ByRef ItemValues() As ReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors", IsNullable:=true)> ByRef Errors() As OPCError) As ReplyBase
             ' Only Options and ItemList go out. results holds the function result, then
             ' ItemValues, then Errors.
@@ -222,7 +228,7 @@ Namespace WebReference1
         ''' ReturnItemVal is sent as an attribute. ItemValues and Errors are filled from the reply,
         ''' as in Read.
         ''' </summary>
-        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Write", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Bare)>  _
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Write", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function Write(<System.Xml.Serialization.XmlElementAttribute(IsNullable:=true)> ByVal Options As RequestOptions, <System.Xml.Serialization.XmlElementAttribute("ItemList")> ByVal ItemList() As WriteRequestItemList, <System.Xml.Serialization.XmlAttributeAttribute()> ByVal ReturnItemVal As Boolean, <System.Xml.Serialization.XmlElementAttribute("ItemValues", IsNullable:=true)> ByRef ItemValues() As ReplyItemList, <System.Xml.Serialization.XmlElementAttribute("Errors", IsNullable:=true)> ByRef Errors() As OPCError) As ReplyBase
             Dim results() As Object = Me.Invoke("Write", New Object() {Options, ItemList, ReturnItemVal})
             ItemValues = CType(results(1),ReplyItemList())
