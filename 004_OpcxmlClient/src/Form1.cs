@@ -4,6 +4,7 @@ using System.ComponentModel;
 using System.Windows.Forms;
 using System.Configuration;
 using OpcxmlClient.localhost;
+using AutoPoll.xmldasrv;
 using System.Xml;
 
 namespace OpcxmlClient
@@ -981,7 +982,7 @@ namespace OpcxmlClient
 							// menuRWItemAppend_Click use to tell branches from items.
 							if ( cbBrowseFullNames.Checked ) 
 								browseElements += "+ " + b.ItemPath + b.ItemName + "\r\n" ;
-							else browseElements += "+ " + b.ItemPath +  "\r\n" ;
+							else browseElements += "+ " + b.ItemName +  "\r\n" ;
 						}
 					}
 				}
@@ -1233,6 +1234,9 @@ namespace OpcxmlClient
 			// top of the item path list for the next browse.
 			if ( browsetext2.StartsWith("+ ") ) 
 			{
+				// Mono keeps the selected index when an item is inserted before it, so clear it
+				// first or selecting index 0 changes nothing.
+				cbBrowseItemPath.SelectedIndex=-1 ;
 				cbBrowseItemPath.Items.Insert(0,browsetext2.Substring(2) );
 				cbBrowseItemPath.SelectedIndex=0 ;			
 			}

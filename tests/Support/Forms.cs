@@ -1,0 +1,71 @@
+// Test support for the Windows Forms clients: runs a test on its own UI thread, reaches the
+// form's private controls and handlers, and answers the modal dialogs a handler opens.
+using System;
+using System.Linq;
+using System.Reflection;
+using System.Threading;
+using System.Windows.Forms;
+
+namespace TestSupport
+{
+    public static class Ui
+    {
+        const BindingFlags Any = BindingFlags.Instance | BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic;
+
+        public static void Run(Action test)
+        {
+            Exception failure = null;
+            Thread t = new Thread(() =>
+            {
+                try { test(); }
+                catch (Exception ex) { failure = ex; }
+            });
+            t.SetApartmentState(ApartmentState.STA);
+            t.Start();
+            t.Join();
+            if (failure != null) throw new Exception(failure.Message, failure);
+        }
+
+        public static T Get<T>(object form, string name)
+        {
+            return (T)form.GetType().GetField(name, Any).GetValue(form);
+        }
+
+        public static void Call(object form, string handler)
+        {
+            form.GetType().GetMethod(handler, Any).Invoke(form, new object[] { null, EventArgs.Empty });
+        }
+
+        /// <summary>
+        /// Runs open, which shows a modal dialog, and hands that dialog to answer while it is shown;
+        /// the dialog is closed afterwards if answer left it open. Returns the dialog.
+        /// </summary>
+        public static Form Modal(Action open, Action<Form> answer)
+        {
+            Form dialog = null;
+            System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f.Visible);
+                if (dialog == null) return;
+                timer.Stop();
+                answer(dialog);
+                if (dialog.Visible) dialog.Close();
+            };
+            timer.Start();
+            open();
+            timer.Dispose();
+            return dialog;
+        }
+
+        public static void Click(Form dialog, string text)
+        {
+            Descendants(dialog).OfType<Button>().First(b => b.Text == text).PerformClick();
+        }
+
+        public static System.Collections.Generic.IEnumerable<Control> Descendants(Control c)
+        {
+            return c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(Descendants(x)));
+        }
+    }
+}
