@@ -9,6 +9,7 @@ namespace OpcxmlClient
    using System.Configuration;
    using System.IO;
    using OpcxmlClient.localhost;
+   using AutoPoll.xmldasrv;
 
    /// <summary>
    /// Summary description for Form1.
@@ -2248,6 +2249,9 @@ namespace OpcxmlClient
          // browse path, newest first.
          if (s1.StartsWith("+ "))
          {
+            // Mono keeps the selected index when an item is inserted before it, so clear it
+            // first or selecting index 0 changes nothing.
+            cbBrowseItemPath.SelectedIndex = -1;
             cbBrowseItemPath.Items.Insert(0, s1.Substring(2));
             cbBrowseItemPath.SelectedIndex = 0;
          }      

@@ -57,20 +57,6 @@ namespace OpcxmlClient
 		}
 	}
 
-	/// <summary>Edits the URL of the OPC XML-DA service that every request goes to.</summary>
-	public class ConfigUrl : ConfigValueDialog
-	{
-		public ConfigUrl() : base( "Service URL", "URL of the OPC XML-DA service:", Form1.ServiceURL )
-		{
-		}
-
-		protected override void Apply( string value )
-		{
-			Form1.ServiceURL = value ;
-			Form1.ServiceURLuserchanged = true ;
-		}
-	}
-
 	/// <summary>Edits the locale id sent with every request.</summary>
 	public class ConfigLocaleId : ConfigValueDialog
 	{
