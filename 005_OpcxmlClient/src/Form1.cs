@@ -2569,6 +2569,9 @@ namespace OpcxmlClient
             SubscrDefs.Add( sd);
             // The new handle goes to the top of both lists and is selected and checked, so the
             // next cancel or refresh targets it by default.
+            // Mono keeps the selected index when an item is inserted before it, so clear it
+            // first or selecting index 0 changes nothing.
+            cbSelHandle.SelectedIndex = -1;
             cbSelHandle.Items.Insert( 0, subsHandle);
             cbSelHandle.SelectedIndex = 0;
             clSubsHandles.Items.Insert(0, subsHandle);
@@ -2808,7 +2811,7 @@ namespace OpcxmlClient
             statusBarAccess.Text = "";
             string str = "";
             str += "Server State: \t\t" + rb.ServerState.ToString() +"\r\n" +
-               "Client request at: \t\t" + RefreshAsyncState.ToString() + "\r\n" +
+               "Client request at: \t\t" + ar.AsyncState.ToString() + "\r\n" +
                "Server received at: \t\t" + MsTimeString(rb.RcvTime) + "\r\n" +
                "Server replied at: \t\t" + MsTimeString(rb.ReplyTime) + "\r\n" +
                "Client received reply at: \t" + MsTimeString(clientReplyTime) + "\r\n";

@@ -12,19 +12,36 @@ namespace TestSupport
     {
         const BindingFlags Any = BindingFlags.Instance | BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic;
 
+        static readonly System.Collections.Concurrent.BlockingCollection<Action> work = new System.Collections.Concurrent.BlockingCollection<Action>();
+
+        /// <summary>
+        /// Runs a test on the one UI thread that every test shares: Windows Forms under Mono posts
+        /// asynchronous callbacks to the thread that made the first control.
+        /// </summary>
         public static void Run(Action test)
         {
+            lock (work)
+                if (uiThread == null)
+                {
+                    uiThread = new Thread(() => { foreach (Action a in work.GetConsumingEnumerable()) a(); }) { IsBackground = true };
+                    uiThread.SetApartmentState(ApartmentState.STA);
+                    uiThread.Start();
+                }
             Exception failure = null;
-            Thread t = new Thread(() =>
+            using (ManualResetEventSlim done = new ManualResetEventSlim())
             {
-                try { test(); }
-                catch (Exception ex) { failure = ex; }
-            });
-            t.SetApartmentState(ApartmentState.STA);
-            t.Start();
-            t.Join();
+                work.Add(() =>
+                {
+                    try { test(); }
+                    catch (Exception ex) { failure = ex; }
+                    done.Set();
+                });
+                done.Wait();
+            }
             if (failure != null) throw new Exception(failure.Message, failure);
         }
+
+        static Thread uiThread;
 
         public static T Get<T>(object form, string name)
         {
