@@ -5,16 +5,17 @@ using System.Windows.Forms;
 namespace OpcxmlClient
 {
 	/// <summary>
-	/// A small dialog that edits one setting of Form1: OK stores the text, Cancel keeps the old value.
+	/// A small dialog that edits one value, such as a setting of Form1: OK hands the text to Apply
+	/// and closes when Apply takes it; Cancel keeps the old value.
 	/// </summary>
-	public abstract class ConfigValueDialog : System.Windows.Forms.Form
+	public abstract class ValueDialog : System.Windows.Forms.Form
 	{
 		protected System.Windows.Forms.Label label1;
 		protected System.Windows.Forms.TextBox tbValue;
 		protected System.Windows.Forms.Button buttOK;
 		protected System.Windows.Forms.Button buttCancel;
 
-		protected ConfigValueDialog( string title, string caption, string value )
+		protected ValueDialog( string title, string caption, string value )
 		{
 			this.label1 = new System.Windows.Forms.Label();
 			this.tbValue = new System.Windows.Forms.TextBox();
@@ -46,28 +47,29 @@ namespace OpcxmlClient
 			this.Text = title;
 		}
 
-		/// <summary>Stores the edited text in Form1.</summary>
-		protected abstract void Apply( string value );
+		/// <summary>Stores the edited text; false keeps the dialog open.</summary>
+		protected abstract bool Apply( string value );
 
 		private void buttOK_Click(object sender, EventArgs e)
 		{
-			Apply( tbValue.Text ) ;
+			if ( !Apply( tbValue.Text ) ) return ;
 			this.DialogResult = System.Windows.Forms.DialogResult.OK;
 			this.Close();
 		}
 	}
 
 	/// <summary>Edits the locale id sent with every request.</summary>
-	public class ConfigLocaleId : ConfigValueDialog
+	public class ConfigLocaleId : ValueDialog
 	{
 		public ConfigLocaleId() : base( "Locale Id", "Locale id sent with the requests (e.g. en-US):", Form1.LocaleId )
 		{
 		}
 
-		protected override void Apply( string value )
+		protected override bool Apply( string value )
 		{
 			Form1.LocaleId = value ;
 			Form1.LocaleIduserchanged = true ;
+			return true ;
 		}
 	}
 }

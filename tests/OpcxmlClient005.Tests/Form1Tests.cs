@@ -160,7 +160,7 @@ namespace OpcxmlClient005.Tests
                 Get<CheckBox>(form, "cbBuffering").Checked = true;
                 Ui.Call(form, "ButtonSubscriptionAdd_Click");
                 Assert.Equal(new[] { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1" }, Column(refresh, 0));
-                Assert.IsType<double>(refresh.Items[0].Tag);
+                double subscribed = Assert.IsType<double>(refresh.Items[0].Tag);
                 string first = pick.Text;
                 Assert.Equal(first, handles.Items[0]);
 
@@ -187,8 +187,9 @@ namespace OpcxmlClient005.Tests
                 Ui.Call(form, "ButtonRefresh_Click");
                 Assert.Equal("Refresh Request active.\nWaiting for Reply", Text(form, "tbRefreshRslt"));
                 WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
-                Assert.True(refresh.Items.Count >= 2, string.Join(",", Column(refresh, 0)));
+                Assert.NotEmpty(refresh.Items);
                 Assert.All(Column(refresh, 0), n => Assert.Equal("SimulatedData.Ramp", n));
+                Assert.NotEqual(subscribed, refresh.Items[refresh.Items.Count - 1].Tag);
                 Assert.Equal("good", Column(refresh, 3)[0]);
 
                 Ui.Call(form, "ButtonRefresh_Click");
