@@ -9,12 +9,6 @@ using Xunit;
 
 namespace AutoPoll.Tests
 {
-    public sealed class StandInFixture : IDisposable
-    {
-        public readonly StandIn Server = new StandIn();
-        public void Dispose() { Server.Dispose(); }
-    }
-
     /// <summary>The proxy's calls that 004 and 005 rest on, against the stand-in server.</summary>
     public class ProxyTests : IClassFixture<StandInFixture>
     {

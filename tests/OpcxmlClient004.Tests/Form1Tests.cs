@@ -7,12 +7,6 @@ using Xunit;
 
 namespace OpcxmlClient004.Tests
 {
-    public sealed class StandInFixture : IDisposable
-    {
-        public readonly StandIn Server = new StandIn();
-        public void Dispose() { Server.Dispose(); }
-    }
-
     /// <summary>
     /// 004's Form1 through its own handlers and controls, against the stand-in server; this
     /// project's config sets a WritePassword.

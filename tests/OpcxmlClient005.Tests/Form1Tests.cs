@@ -9,12 +9,6 @@ using Xunit;
 
 namespace OpcxmlClient005.Tests
 {
-    public sealed class StandInFixture : IDisposable
-    {
-        public readonly StandIn Server = new StandIn();
-        public void Dispose() { Server.Dispose(); }
-    }
-
     /// <summary>005's Form1 through its own handlers and controls, against the stand-in server.</summary>
     public class Form1Tests : IClassFixture<StandInFixture>
     {

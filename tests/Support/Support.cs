@@ -64,6 +64,13 @@ namespace TestSupport
         }
     }
 
+    /// <summary>One stand-in server for all the tests of a class.</summary>
+    public sealed class StandInFixture : IDisposable
+    {
+        public readonly StandIn Server = new StandIn();
+        public void Dispose() { Server.Dispose(); }
+    }
+
     /// <summary>
     /// A copy of a page folder, its ServerId pointed at the given server, served by
     /// tools/serve-page.sh, with one browser session.
