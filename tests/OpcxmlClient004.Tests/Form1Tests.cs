@@ -37,17 +37,8 @@ namespace OpcxmlClient004.Tests
         static ListView Items(Form1 form) { return Ui.Get<ListView>(form, "lvRWData"); }
         static string Text(Form1 form, string box) { return Ui.Get<Control>(form, box).Text; }
 
-        static void SetItems(Form1 form, params string[] rows)
-        {
-            Items(form).Items.Clear();
-            foreach (string row in rows)
-                Items(form).Items.Add(new ListViewItem(row.Split('=')));
-        }
-
-        static string[] Column(Form1 form, int col)
-        {
-            return Items(form).Items.Cast<ListViewItem>().Select(i => i.SubItems.Count > col ? i.SubItems[col].Text : null).ToArray();
-        }
+        static void SetItems(Form1 form, params string[] rows) { Ui.SetRows(Items(form), rows); }
+        static string[] Column(Form1 form, int col) { return Ui.Column(Items(form), col); }
 
         [Fact]
         public void GetStatusShowsVendorLocalesAndTheRevisedLocaleThatConfigLocaleIdSets()

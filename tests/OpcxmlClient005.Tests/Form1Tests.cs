@@ -40,22 +40,11 @@ namespace OpcxmlClient005.Tests
         static T Get<T>(Form1 form, string name) { return Ui.Get<T>(form, name); }
         static string Text(Form1 form, string name) { return Ui.Get<Control>(form, name).Text; }
 
-        static void SetRows(ListView lv, params string[] rows)
-        {
-            lv.Items.Clear();
-            foreach (string row in rows) lv.Items.Add(new ListViewItem(row.Split('=')));
-        }
-
         /// <summary>Selects a row of a list, with the list's tab page brought to the front.</summary>
         static void Select(ListView lv, int row)
         {
             if (lv.Parent is TabPage) ((TabControl)lv.Parent.Parent).SelectedTab = (TabPage)lv.Parent;
             foreach (ListViewItem i in lv.Items) i.Selected = i.Index == row;
-        }
-
-        static string[] Column(ListView lv, int col)
-        {
-            return lv.Items.Cast<ListViewItem>().Select(i => i.SubItems.Count > col ? i.SubItems[col].Text : null).ToArray();
         }
 
         static void Answer(Form1 form, string menu, string text)
@@ -92,7 +81,7 @@ namespace OpcxmlClient005.Tests
                 Ui.Call(form, "ButtonGetSrvStatus_Click");
                 Assert.EndsWith("Revised Locale Id:\tde-DE", Text(form, "tbCmdSrvStatus"));
 
-                SetRows(Get<ListView>(form, "lvSubscriptionAdd"), "SimulatedData.Ramp");
+                Ui.SetRows(Get<ListView>(form, "lvSubscriptionAdd"), "SimulatedData.Ramp");
                 Ui.Call(form, "ButtonSubscriptionAdd_Click");
                 SubscriptionDef sd = Get<IEnumerable>(form, "SubscrDefs").Cast<SubscriptionDef>().Single();
                 Assert.Equal("ch9", sd.ClientReqHandle);
@@ -127,16 +116,16 @@ namespace OpcxmlClient005.Tests
             WithForm(form =>
             {
                 ListView rw = Get<ListView>(form, "lvRWData");
-                SetRows(rw, "Channel_1.Device_1.Tag_1=-5", "SimulatedData.Ramp=1", "Channel_1.Device_1.Bool_1");
+                Ui.SetRows(rw, "Channel_1.Device_1.Tag_1=-5", "SimulatedData.Ramp=1", "Channel_1.Device_1.Bool_1");
                 Ui.Call(form, "ButtonWrite_Click");
-                Assert.Equal(new[] { null, "E_READONLY", null }, Column(rw, 2));
+                Assert.Equal(new[] { null, "E_READONLY", null }, Ui.Column(rw, 2));
 
-                SetRows(rw, "Channel_1.Device_1.Tag_1", "No.Such");
+                Ui.SetRows(rw, "Channel_1.Device_1.Tag_1", "No.Such");
                 Ui.Call(form, "ButtonRead_Click");
-                Assert.Equal(new[] { "-5", "" }, Column(rw, 1));
-                Assert.Equal(new[] { "", "E_UNKNOWNITEMNAME" }, Column(rw, 2));
-                Assert.Equal(new[] { "good", "" }, Column(rw, 3));
-                Assert.NotEqual("", Column(rw, 4)[0]);
+                Assert.Equal(new[] { "-5", "" }, Ui.Column(rw, 1));
+                Assert.Equal(new[] { "", "E_UNKNOWNITEMNAME" }, Ui.Column(rw, 2));
+                Assert.Equal(new[] { "good", "" }, Ui.Column(rw, 3));
+                Assert.NotEqual("", Ui.Column(rw, 4)[0]);
                 Assert.Equal(-5, rw.Items[0].Tag);
             });
         }
@@ -149,23 +138,23 @@ namespace OpcxmlClient005.Tests
                 ListView add = Get<ListView>(form, "lvSubscriptionAdd"), refresh = Get<ListView>(form, "lvRefresh");
                 CheckedListBox handles = Get<CheckedListBox>(form, "clSubsHandles");
                 ComboBox pick = Get<ComboBox>(form, "cbSelHandle");
-                SetRows(add, "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1");
+                Ui.SetRows(add, "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1");
                 Get<CheckBox>(form, "cbValuesOnReturn").Checked = true;
                 Get<CheckBox>(form, "cbBuffering").Checked = true;
                 Ui.Call(form, "ButtonSubscriptionAdd_Click");
-                Assert.Equal(new[] { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1" }, Column(refresh, 0));
+                Assert.Equal(new[] { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1" }, Ui.Column(refresh, 0));
                 double subscribed = Assert.IsType<double>(refresh.Items[0].Tag);
                 string first = pick.Text;
                 Assert.Equal(first, handles.Items[0]);
 
-                SetRows(add, "SimulatedData.Sine");
+                Ui.SetRows(add, "SimulatedData.Sine");
                 Get<TextBox>(form, "tbDeadband").Text = "0.5";
                 Get<CheckBox>(form, "cbValuesOnReturn").Checked = false;
                 Ui.Call(form, "ButtonSubscriptionAdd_Click");
                 string second = pick.Text;
                 Assert.NotEqual(first, second);
                 pick.SelectedItem = first;
-                Assert.Equal(new[] { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1" }, Column(add, 0));
+                Assert.Equal(new[] { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1" }, Ui.Column(add, 0));
                 Assert.Equal("", Text(form, "tbDeadband"));
                 Assert.True(Get<CheckBox>(form, "cbValuesOnReturn").Checked);
 
@@ -182,9 +171,9 @@ namespace OpcxmlClient005.Tests
                 Assert.Equal("Refresh Request active.\nWaiting for Reply", Text(form, "tbRefreshRslt"));
                 WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
                 Assert.NotEmpty(refresh.Items);
-                Assert.All(Column(refresh, 0), n => Assert.Equal("SimulatedData.Ramp", n));
+                Assert.All(Ui.Column(refresh, 0), n => Assert.Equal("SimulatedData.Ramp", n));
                 Assert.NotEqual(subscribed, refresh.Items[refresh.Items.Count - 1].Tag);
-                Assert.Equal("good", Column(refresh, 3)[0]);
+                Assert.Equal("good", Ui.Column(refresh, 3)[0]);
 
                 Ui.Call(form, "ButtonRefresh_Click");
                 Ui.Call(form, "ButtonRefreshCancel_Click");
@@ -234,7 +223,7 @@ namespace OpcxmlClient005.Tests
                     Assert.True(Ui.Get<RadioButton>(d, "rbArray").Checked);
                     Assert.Equal("int", Ui.Get<ComboBox>(d, "cobType").Text);
                     ListView lv = Ui.Get<ListView>(d, "lvValue");
-                    Assert.Equal(new[] { "1", "2", "3" }, Column(lv, 1));
+                    Assert.Equal(new[] { "1", "2", "3" }, Ui.Column(lv, 1));
                     System.Drawing.Rectangle row = lv.Items[1].Bounds;
                     Ui.Modal(() => d.GetType().GetMethod("lvValue_MouseDown", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)
                         .Invoke(d, new object[] { lv, new MouseEventArgs(MouseButtons.Left, 1, row.X + 5, row.Y + row.Height / 2, 0) }), v =>
@@ -264,7 +253,7 @@ namespace OpcxmlClient005.Tests
                 form.GetType().GetMethod("tpGetProperties_Paint", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(form, new object[] { null, null });
                 CheckedListBox ids = Get<CheckedListBox>(form, "clbPropertyIds");
                 ListView props = Get<ListView>(form, "lvProperties");
-                SetRows(props, "Channel_1.Device_1.Tag_1", "No.Such");
+                Ui.SetRows(props, "Channel_1.Device_1.Tag_1", "No.Such");
                 Ui.Call(form, "ButtonGetProperties_Click");
                 Assert.Equal("No Properties selected.", Text(form, "tbGetPropertiesResult"));
 
@@ -272,15 +261,15 @@ namespace OpcxmlClient005.Tests
                 ids.SetItemChecked(ids.Items.IndexOf("euType"), true);
                 Get<CheckBox>(form, "cbPropertyValues").Checked = true;
                 Ui.Call(form, "ButtonGetProperties_Click");
-                Assert.Equal(new[] { "accessRights", "euType", "" }, Column(props, 1));
-                Assert.Equal(new[] { "readWritable", "E_INVALIDPID", "E_UNKNOWNITEMNAME" }, Column(props, 2));
+                Assert.Equal(new[] { "accessRights", "euType", "" }, Ui.Column(props, 1));
+                Assert.Equal(new[] { "readWritable", "E_INVALIDPID", "E_UNKNOWNITEMNAME" }, Ui.Column(props, 2));
 
                 for (int i = 0; i < ids.Items.Count; i++) ids.SetItemChecked(i, false);
                 Get<CheckBox>(form, "cbAllProperties").Checked = true;
-                SetRows(props, "SimulatedData.Sine");
+                Ui.SetRows(props, "SimulatedData.Sine");
                 Ui.Call(form, "ButtonGetProperties_Click");
                 Assert.Equal(6, props.Items.Count);
-                Assert.Equal("http://www.w3.org/2001/XMLSchema:double", Column(props, 2)[0]);
+                Assert.Equal("http://www.w3.org/2001/XMLSchema:double", Ui.Column(props, 2)[0]);
             });
         }
 
@@ -293,19 +282,19 @@ namespace OpcxmlClient005.Tests
                 browse.Text = "+ Channel_1\r\n  A.B\r\n  C\r\n  D\r\n";
                 browse.Select(browse.Text.IndexOf("  C"), 8);
                 ListView rw = Get<ListView>(form, "lvRWData"), add = Get<ListView>(form, "lvSubscriptionAdd"), props = Get<ListView>(form, "lvProperties");
-                SetRows(rw, "old");
+                Ui.SetRows(rw, "old");
                 Get<MenuItem>(form, "menuRWItemAppendSel").PerformClick();
-                Assert.Equal(new[] { "old", "C", "D" }, Column(rw, 0));
+                Assert.Equal(new[] { "old", "C", "D" }, Ui.Column(rw, 0));
                 Get<MenuItem>(form, "menuRWItemCopy").PerformClick();
-                Assert.Equal(new[] { "A.B", "C", "D" }, Column(rw, 0));
+                Assert.Equal(new[] { "A.B", "C", "D" }, Ui.Column(rw, 0));
                 Get<MenuItem>(form, "menuAddSubsCopySel").PerformClick();
-                Assert.Equal(new[] { "C", "D" }, Column(add, 0));
+                Assert.Equal(new[] { "C", "D" }, Ui.Column(add, 0));
                 Get<MenuItem>(form, "menuAddSubsAppend").PerformClick();
                 Get<MenuItem>(form, "menuAddSubsAdd").PerformClick();
-                Assert.Equal(new[] { "C", "D", "A.B", "C", "D", "new" }, Column(add, 0));
+                Assert.Equal(new[] { "C", "D", "A.B", "C", "D", "new" }, Ui.Column(add, 0));
                 Get<MenuItem>(form, "menuGetPropCopySel").PerformClick();
                 Get<MenuItem>(form, "menuGetPropAppend").PerformClick();
-                Assert.Equal(new[] { "C", "D", "A.B", "C", "D" }, Column(props, 0));
+                Assert.Equal(new[] { "C", "D", "A.B", "C", "D" }, Ui.Column(props, 0));
                 Get<MenuItem>(form, "menuGetPropClear").PerformClick();
                 Assert.Empty(props.Items);
 
@@ -317,7 +306,7 @@ namespace OpcxmlClient005.Tests
                 });
                 Assert.Equal("E", add.Items[1].Text);
 
-                SetRows(props, "x", "y");
+                Ui.SetRows(props, "x", "y");
                 Select(props, 1);
                 Ui.Modal(() => Ui.Call(form, "lvProperties_Click"), d =>
                 {
@@ -330,7 +319,7 @@ namespace OpcxmlClient005.Tests
                     Ui.Descendants(d).OfType<TextBox>().Single().Text = "z";
                     Ui.Click(d, "OK");
                 });
-                Assert.Equal(new[] { "x", "z" }, Column(props, 0));
+                Assert.Equal(new[] { "x", "z" }, Ui.Column(props, 0));
             });
         }
 

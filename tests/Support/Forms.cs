@@ -75,6 +75,19 @@ namespace TestSupport
             return dialog;
         }
 
+        /// <summary>Fills a list with rows, each "item=value=..." split into its columns.</summary>
+        public static void SetRows(ListView lv, params string[] rows)
+        {
+            lv.Items.Clear();
+            foreach (string row in rows) lv.Items.Add(new ListViewItem(row.Split('=')));
+        }
+
+        /// <summary>One column of a list; null for a row that has no such column.</summary>
+        public static string[] Column(ListView lv, int col)
+        {
+            return lv.Items.Cast<ListViewItem>().Select(i => i.SubItems.Count > col ? i.SubItems[col].Text : null).ToArray();
+        }
+
         public static void Click(Form dialog, string text)
         {
             Descendants(dialog).OfType<Button>().First(b => b.Text == text).PerformClick();
