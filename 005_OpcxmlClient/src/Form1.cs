@@ -2517,6 +2517,7 @@ namespace OpcxmlClient
             // The sampling rate must parse as an integer; a non-numeric entry throws here, outside
             // the try block.
             sd.sList.Items[i].RequestedSamplingRate = Convert.ToInt32(this.tbSamplingRate.Text);
+            sd.sList.Items[i].RequestedSamplingRateSpecified = true;
             // delete all results except first ([0])
             while (lvSubscriptionAdd.Items[i].SubItems.Count > 1)
                lvSubscriptionAdd.Items[i].SubItems.RemoveAt(1);
@@ -2601,9 +2602,6 @@ namespace OpcxmlClient
                 } 
                  if (itemValue.ItemValue.ResultID != null)
                  {
-                    // Called before any refresh rows are added for this reply, so it relies on the
-                    // refresh list already holding a row at this index.
-                    lvRefresh.Items[i].Tag = null;
                     lvSubscriptionAdd.Items[i].SubItems.Add(itemValue.ItemValue.ResultID.Name);
                  }
                 if (returnValues)

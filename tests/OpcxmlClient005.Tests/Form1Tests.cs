@@ -138,11 +138,15 @@ namespace OpcxmlClient005.Tests
                 ListView add = Get<ListView>(form, "lvSubscriptionAdd"), refresh = Get<ListView>(form, "lvRefresh");
                 CheckedListBox handles = Get<CheckedListBox>(form, "clSubsHandles");
                 ComboBox pick = Get<ComboBox>(form, "cbSelHandle");
-                Ui.SetRows(add, "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1");
+                string[] names = { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1", "SimulatedData.Nope" };
+                Ui.SetRows(add, names);
                 Get<CheckBox>(form, "cbValuesOnReturn").Checked = true;
                 Get<CheckBox>(form, "cbBuffering").Checked = true;
+                Get<TextBox>(form, "tbSamplingRate").Text = "100";
                 Ui.Call(form, "ButtonSubscriptionAdd_Click");
-                Assert.Equal(new[] { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1" }, Ui.Column(refresh, 0));
+                Assert.StartsWith("Server State", Text(form, "tbSubscriptionRslt"));
+                Assert.Equal(new[] { null, null, "E_UNKNOWNITEMNAME" }, Ui.Column(add, 1));
+                Assert.Equal(names, Ui.Column(refresh, 0));
                 double subscribed = Assert.IsType<double>(refresh.Items[0].Tag);
                 string first = pick.Text;
                 Assert.Equal(first, handles.Items[0]);
@@ -154,7 +158,7 @@ namespace OpcxmlClient005.Tests
                 string second = pick.Text;
                 Assert.NotEqual(first, second);
                 pick.SelectedItem = first;
-                Assert.Equal(new[] { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1" }, Ui.Column(add, 0));
+                Assert.Equal(names, Ui.Column(add, 0));
                 Assert.Equal("", Text(form, "tbDeadband"));
                 Assert.True(Get<CheckBox>(form, "cbValuesOnReturn").Checked);
 
@@ -170,7 +174,8 @@ namespace OpcxmlClient005.Tests
                 Ui.Call(form, "ButtonRefresh_Click");
                 Assert.Equal("Refresh Request active.\nWaiting for Reply", Text(form, "tbRefreshRslt"));
                 WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
-                Assert.NotEmpty(refresh.Items);
+                // Sampled every 100 ms and buffered, the ramp gives far more than the 1000 ms default's few values.
+                Assert.True(refresh.Items.Count >= 10, refresh.Items.Count + " values");
                 Assert.All(Ui.Column(refresh, 0), n => Assert.Equal("SimulatedData.Ramp", n));
                 Assert.NotEqual(subscribed, refresh.Items[refresh.Items.Count - 1].Tag);
                 Assert.Equal("good", Ui.Column(refresh, 3)[0]);
