@@ -2788,11 +2788,16 @@ namespace OpcxmlClient
 
 
       /// <summary>
-      /// Runs as the completion callback of the asynchronous refresh and updates controls from that
-      /// context.
+      /// Runs as the completion callback of the asynchronous refresh; called on another thread, it
+      /// hands itself to the form's thread, which updates the controls.
       /// </summary>
       private void RefreshReply(IAsyncResult ar)
       {
+         if (InvokeRequired)
+         {
+            BeginInvoke(new AsyncCallback(this.RefreshReply), ar);
+            return;
+         }
          try
          {
             bool dataBufferOverflow;

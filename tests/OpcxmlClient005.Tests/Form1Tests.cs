@@ -167,25 +167,34 @@ namespace OpcxmlClient005.Tests
                 Ui.Call(form, "ButtonRefresh_Click");
                 Assert.Equal("No subscription selected.", Text(form, "tbRefreshRslt"));
 
-                handles.SetItemChecked(handles.Items.IndexOf(first), true);
-                Get<TextBox>(form, "tbHoldTime").Text = "3";
-                Get<TextBox>(form, "tbWaitTime").Text = "3000";
-                Ui.Call(form, "ButtonRefresh_Click");
-                Ui.Call(form, "ButtonRefresh_Click");
-                Assert.Equal("Refresh Request active.\nWaiting for Reply", Text(form, "tbRefreshRslt"));
-                WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
-                // Sampled every 100 ms and buffered, the ramp gives far more than the 1000 ms default's few values.
-                Assert.True(refresh.Items.Count >= 10, refresh.Items.Count + " values");
-                Assert.All(Ui.Column(refresh, 0), n => Assert.Equal("SimulatedData.Ramp", n));
-                Assert.NotEqual(subscribed, refresh.Items[refresh.Items.Count - 1].Tag);
-                Assert.Equal("good", Ui.Column(refresh, 3)[0]);
+                // The reply comes on the web call's thread; a control it touched from there would throw.
+                Control.CheckForIllegalCrossThreadCalls = true;
+                try
+                {
+                    handles.SetItemChecked(handles.Items.IndexOf(first), true);
+                    Get<TextBox>(form, "tbHoldTime").Text = "3";
+                    Get<TextBox>(form, "tbWaitTime").Text = "3000";
+                    Ui.Call(form, "ButtonRefresh_Click");
+                    Ui.Call(form, "ButtonRefresh_Click");
+                    Assert.Equal("Refresh Request active.\nWaiting for Reply", Text(form, "tbRefreshRslt"));
+                    WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
+                    // Sampled every 100 ms and buffered, the ramp gives far more than the 1000 ms default's few values.
+                    Assert.True(refresh.Items.Count >= 10, refresh.Items.Count + " values");
+                    Assert.All(Ui.Column(refresh, 0), n => Assert.Equal("SimulatedData.Ramp", n));
+                    Assert.NotEqual(subscribed, refresh.Items[refresh.Items.Count - 1].Tag);
+                    Assert.Equal("good", Ui.Column(refresh, 3)[0]);
 
-                Ui.Call(form, "ButtonRefresh_Click");
-                Ui.Call(form, "ButtonRefreshCancel_Click");
-                Assert.Empty(refresh.Items);
-                Assert.Equal("Refresh Request cancelled", Text(form, "tbRefreshRslt"));
-                Assert.Null(Get<object>(form, "RefreshAsyncState"));
-                WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
+                    Ui.Call(form, "ButtonRefresh_Click");
+                    Ui.Call(form, "ButtonRefreshCancel_Click");
+                    Assert.Empty(refresh.Items);
+                    Assert.Equal("Refresh Request cancelled", Text(form, "tbRefreshRslt"));
+                    Assert.Null(Get<object>(form, "RefreshAsyncState"));
+                    WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
+                }
+                finally
+                {
+                    Control.CheckForIllegalCrossThreadCalls = false;
+                }
 
                 pick.SelectedItem = first;
                 Ui.Call(form, "ButtonSubscriptionCancel_Click");
