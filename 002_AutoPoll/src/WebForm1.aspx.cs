@@ -42,6 +42,12 @@ namespace AutoPoll
 		private void Page_Load(object sender, System.EventArgs e)
 		{
 			ErrText.Text = "";
+			// Only a server named in the Servers setting of Web.config is called.
+			if (Array.IndexOf(System.Web.Configuration.WebConfigurationManager.AppSettings["Servers"].Split(' '), ServerId.Text) < 0)
+			{
+				ErrText.Text = "The server is not one of the servers this page may call.";
+				return;
+			}
 
 			if (Session["SubscrHandle"] == null)
 			{
@@ -157,9 +163,9 @@ namespace AutoPoll
 													  out Errors,
 													  out ExchangeLifetimeState);
 
-				if (InvalidSubscrHandles.Length > 0)
+				if (InvalidSubscrHandles != null && InvalidSubscrHandles.Length > 0)
 					return false;
-				if (RIL.Length == 0)  // no changes since last poll
+				if (RIL == null || RIL.Length == 0)  // no changes since last poll
 					return true;
 					
 				foreach (xmldasrv.ItemValue IV in RIL[0].Items)

@@ -43,6 +43,10 @@ Public Class WebForm1
         Dim Errors() As xmldasrv.OPCError
         Dim ReplyBase As xmldasrv.ReplyBase
         Dim Item As xmldasrv.ItemValue
+        ' Only a server named in the Servers setting of Web.config is called.
+        If Array.IndexOf(System.Web.Configuration.WebConfigurationManager.AppSettings("Servers").Split(" "c), ServerId.Text) < 0 Then
+            Throw New HttpException(403, "The server is not one of the servers this page may call.")
+        End If
         Service.Url = ServerId.Text
 
 

@@ -1257,12 +1257,13 @@ namespace OpcxmlClient
 
 		private void lvRWData_Click(object sender, EventArgs e)
 		{
-			// Opens the editor for the first selected row; the list allows only one selection.
-			if ( (lvRWData.SelectedIndices) != null )
+			// Opens the editor for the first selected row, if any; the list allows only one selection.
+			if ( lvRWData.SelectedIndices.Count > 0 )
 			{
 				RWItemModify modify = new RWItemModify( ref lvRWData, lvRWData.SelectedIndices[0] );
 				modify.Location = this.Location + new Size(50,350) ;
 				modify.ShowDialog() ;
+				modify.Dispose() ;
 			}
 		}
 

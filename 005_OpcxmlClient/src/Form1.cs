@@ -298,9 +298,7 @@ namespace OpcxmlClient
       {
          ServiceURL = cbServiceUrl.Text;
          this.statusBarURL.Text = ServiceURL;
-         // A typed URL that is not among the built-in ones is added at the top of the combo;
-         // isNewUrl checks only the static array, so the same typed URL can be added more than
-         // once.
+         // A typed URL that is not among the built-in ones or in the combo is added at its top.
          if (isNewUrl(cbServiceUrl.Text))
             cbServiceUrl.Items.Insert(0, cbServiceUrl.Text);
       }
@@ -312,7 +310,7 @@ namespace OpcxmlClient
             cbServiceUrl.Items.Insert(0, cbServiceUrl.Text);
       }
       /// <summary>
-      /// True when sel matches none of the non-null built-in URLs.
+      /// True when sel matches none of the non-null built-in URLs and no entry of the combo.
       /// </summary>
       private bool isNewUrl(string sel)
       {
@@ -322,7 +320,7 @@ namespace OpcxmlClient
             if (Urls[i] == sel)
                return(false);
          }
-         return(true);
+         return(!cbServiceUrl.Items.Contains(sel));
       }
 
       private void menuLocaleID_Click(object sender, System.EventArgs e)
@@ -2275,9 +2273,8 @@ namespace OpcxmlClient
 
       private void lvRWData_Click(object sender, System.EventArgs e)
       {
-         // SelectedIndices is a collection and never null, so this test always passes; the click
-         // follows a selection and opens the editor for the first selected row.
-         if (lvRWData.SelectedIndices != null)
+         // The click follows a selection and opens the editor for the first selected row, if any.
+         if (lvRWData.SelectedIndices.Count > 0)
          {
             RWItemModify DlgRWItem = new RWItemModify(ref this.lvRWData, lvRWData.SelectedIndices[0]);
             DlgRWItem.Location = base.Location + new Size(50,350);
@@ -2399,7 +2396,7 @@ namespace OpcxmlClient
 
       private void lvSubscriptionAdd_Click(object sender, System.EventArgs e)
       {
-         if (lvSubscriptionAdd.SelectedIndices != null)
+         if (lvSubscriptionAdd.SelectedIndices.Count > 0)
          {
             RWItemModify DlgRWItem = new RWItemModify( ref this.lvSubscriptionAdd, lvSubscriptionAdd.SelectedIndices[0]);
             DlgRWItem.Location = base.Location + new Size(50,350);
@@ -2496,32 +2493,40 @@ namespace OpcxmlClient
          sd.ValuesOnReturn = this.cbValuesOnReturn.Checked;
 
          int i = 0;
-         foreach (ListViewItem lvi in lvSubscriptionAdd.Items)
+         try
          {
-            sd.sList.Items[i] = new SubscribeRequestItem();
-            // The client item handle is the row index as text, e.g. "0", "1", "2", so each handle
-            // is unique within one subscription.
-            sd.sList.Items[i].ClientItemHandle = i.ToString();
-            // An empty deadband text sends no deadband; any other text must parse as a number or
-            // the conversion throws before the request is built.
-            if (this.tbDeadband.Text == "")
-               sd.sList.Items[i].DeadbandSpecified = false;
-            else
+            foreach (ListViewItem lvi in lvSubscriptionAdd.Items)
             {
-               sd.sList.Items[i].DeadbandSpecified = true;
-               sd.sList.Items[i].Deadband = Convert.ToSingle( this.tbDeadband.Text);
+               sd.sList.Items[i] = new SubscribeRequestItem();
+               // The client item handle is the row index as text, e.g. "0", "1", "2", so each handle
+               // is unique within one subscription.
+               sd.sList.Items[i].ClientItemHandle = i.ToString();
+               // An empty deadband text sends no deadband; any other text must parse as a number, or
+               // the conversion throws and the request is not sent.
+               if (this.tbDeadband.Text == "")
+                  sd.sList.Items[i].DeadbandSpecified = false;
+               else
+               {
+                  sd.sList.Items[i].DeadbandSpecified = true;
+                  sd.sList.Items[i].Deadband = Convert.ToSingle( this.tbDeadband.Text);
+               }
+               sd.sList.Items[i].EnableBuffering = this.cbBuffering.Checked;
+               sd.sList.Items[i].EnableBufferingSpecified = true;
+               sd.sList.Items[i].ItemName = lvi.Text;
+               // The sampling rate must parse as an integer; a non-numeric entry throws here, and the
+               // message is shown as the result.
+               sd.sList.Items[i].RequestedSamplingRate = Convert.ToInt32(this.tbSamplingRate.Text);
+               sd.sList.Items[i].RequestedSamplingRateSpecified = true;
+               // delete all results except first ([0])
+               while (lvSubscriptionAdd.Items[i].SubItems.Count > 1)
+                  lvSubscriptionAdd.Items[i].SubItems.RemoveAt(1);
+               i++;
             }
-            sd.sList.Items[i].EnableBuffering = this.cbBuffering.Checked;
-            sd.sList.Items[i].EnableBufferingSpecified = true;
-            sd.sList.Items[i].ItemName = lvi.Text;
-            // The sampling rate must parse as an integer; a non-numeric entry throws here, outside
-            // the try block.
-            sd.sList.Items[i].RequestedSamplingRate = Convert.ToInt32(this.tbSamplingRate.Text);
-            sd.sList.Items[i].RequestedSamplingRateSpecified = true;
-            // delete all results except first ([0])
-            while (lvSubscriptionAdd.Items[i].SubItems.Count > 1)
-               lvSubscriptionAdd.Items[i].SubItems.RemoveAt(1);
-            i++;
+         }
+         catch (Exception ex)
+         {
+            tbSubscriptionRslt.Text = ex.Message;
+            return;
          }
 
          RequestOptions ro = new RequestOptions();
@@ -2782,6 +2787,7 @@ namespace OpcxmlClient
          {
             tbRefreshRslt.Text = ex.Message;
             statusBarAccess.Text = "";
+            RefreshAsyncState = null;
          }
 
       }
@@ -2818,9 +2824,10 @@ namespace OpcxmlClient
                "Server received at: \t\t" + MsTimeString(rb.RcvTime) + "\r\n" +
                "Server replied at: \t\t" + MsTimeString(rb.ReplyTime) + "\r\n" +
                "Client received reply at: \t" + MsTimeString(clientReplyTime) + "\r\n";
-            // Cleared only after its text has been put in the report, which lets the next Refresh
-            // start.
-            RefreshAsyncState = null;
+            // Cleared only after its text has been put in the report, and only if it is this
+            // reply's request that is outstanding, which lets the next Refresh start.
+            if (RefreshAsyncState == ar.AsyncState)
+               RefreshAsyncState = null;
             foreach(string h in invalidSubscriptionHandles)
                str += "Unknown Handle  '" + h + "'\r\n";
             foreach (OPCError err in errors)
@@ -2830,8 +2837,8 @@ namespace OpcxmlClient
             }
             tbRefreshRslt.Text = str;
             // One running row index across all subscriptions, so items from several handles are
-            // listed one after another in a single list.
-            int i=0;
+            // listed one after another in a single list, after any rows already listed.
+            int i=lvRefresh.Items.Count;
             if (results != null)
                foreach (SubscribePolledRefreshReplyItemList itemList in results)
                {
@@ -2873,7 +2880,7 @@ namespace OpcxmlClient
       private void ButtonRefreshCancel_Click(object sender, System.EventArgs e)
       {
          // Only clears the local flag so a new refresh can be sent; the outstanding call still
-         // completes and its callback still fills the list.
+         // completes and its callback still fills the list, but leaves a newer request's flag.
          RefreshAsyncState = null;
          tbRefreshRslt.Text = "Refresh Request cancelled";
       }
@@ -2906,6 +2913,8 @@ namespace OpcxmlClient
                i++;
             }
          }
+         // Rows with empty names are left out.
+         Array.Resize(ref items, i);
          if (items.Length == 0)
          {
             tbGetPropertiesResult.Text = "No Items defined.";
@@ -3042,7 +3051,7 @@ namespace OpcxmlClient
 
       private void lvProperties_Click(object sender, System.EventArgs e)
       {
-         if ( lvProperties.SelectedIndices != null)
+         if ( lvProperties.SelectedIndices.Count > 0)
          {
             int j = lvProperties.SelectedIndices[0];
             GetPropChangeItem DlgPropItem = new GetPropChangeItem(ref this.lvProperties, j);
@@ -3053,7 +3062,7 @@ namespace OpcxmlClient
 
       private void lvGetPropItem_Click(object sender, System.EventArgs e)
       {
-         if( lvProperties.SelectedIndices != null)
+         if( lvProperties.SelectedIndices.Count > 0)
          {
             GetPropChangeItem DlgPropItem = new GetPropChangeItem(ref this.lvProperties, lvProperties.SelectedIndices[0]);
             DlgPropItem.Location = base.Location + new Size(100,250);
@@ -3085,7 +3094,7 @@ namespace OpcxmlClient
 
       private void lvRefresh_Click(object sender, System.EventArgs e)
       {
-         if ( lvRefresh.SelectedIndices != null)
+         if ( lvRefresh.SelectedIndices.Count > 0)
          {
             int j = lvRefresh.SelectedIndices[0];
             object val = lvRefresh.Items[j].Tag;

@@ -65,8 +65,8 @@ namespace OpcxmlClient
 				ArrayList list = new ArrayList();
 				list.AddRange((Array)Value);
 				bool multipleTypes = false;
-				// The first element decides the array kind, so an empty array throws here.
-				Type valueType = list[0].GetType();
+				// The first element decides the array kind; an empty array takes its element type.
+				Type valueType = list.Count > 0 ? list[0].GetType() : Value.GetType().GetElementType();
 				for(int i=1;i<list.Count;i++)
 					if(valueType != list[i].GetType())
 						multipleTypes = true;
@@ -80,7 +80,7 @@ namespace OpcxmlClient
 				else
 				{
 					rbArray.Checked = true;
-					string type = OPCDX.Type.GetQName(list[0]).Name;
+					string type = OPCDX.Type.GetQName(valueType).Name;
 					for(int i=0;i<allTypes.Length;i++)
 						if(type == allTypes[i])
 						{
@@ -370,7 +370,7 @@ namespace OpcxmlClient
 		/// </summary>
 		private void ValueAsSimple()
 		{
-			if(Value.GetType().IsArray)
+			if(Value.GetType().IsArray && ((Array)Value).Length > 0)
 			{
 				// More than two sub-items means the list still shows the anyType layout, so Value
 				// is an object[] and its first element is taken directly.
@@ -415,8 +415,8 @@ namespace OpcxmlClient
 
 			int index = 0;
 			// The first element's runtime type becomes the array's element type. Every other
-			// element is converted to it.
-			type = list[0].GetType();
+			// element is converted to it. An empty array keeps its element type.
+			type = list.Count > 0 ? list[0].GetType() : type.GetElementType();
 
 			lvValue.Items.Clear();
 
@@ -498,6 +498,13 @@ namespace OpcxmlClient
 					{
 						newList.Add(OPCDX.Convert.ChangeType(list[i], 
 							allTypesQN[cobType.SelectedIndex]));
+						// An element that does not convert keeps the array as it is, and the type
+						// shown goes back to the element's type, which lists the rows again.
+						if(newList[i] == null)
+						{
+							cobType.SelectedIndex = Array.IndexOf(allTypes, OPCDX.Type.GetName(list[i]));
+							return;
+						}
 						// Clearing SubItems leaves the item's own text sub-item, so index 0 still
 						// exists and gets the index text.
 						lvValue.Items[i].SubItems.Clear();
@@ -585,9 +592,11 @@ namespace OpcxmlClient
 
 		private void miAddElement_Click(object sender, System.EventArgs e)
 		{
+			// A simple value has no elements, and an empty array no element to repeat.
+			if(rbSimple.Checked || lvValue.Items.Count == 0)
+				return;
 			ListViewItem item = lvValue.Items.Add(lvValue.Items.Count.ToString());
-			// Shares the last row's value sub-item rather than copying it. This assumes at least
-			// one row exists.
+			// Shares the last row's value sub-item rather than copying it.
 			item.SubItems.Add(lvValue.Items[lvValue.Items.Count-2].SubItems[1]);
 			if(rbStruct.Checked)
 			{
@@ -616,7 +625,10 @@ namespace OpcxmlClient
 		private void miRemoveElement_Click(object sender, System.EventArgs e)
 		{
 			// itemIndex is the row last clicked with any button, so Remove acts on that row and
-			// not on the current selection.
+			// not on the current selection; a simple value has no elements, and a row removed
+			// before is gone.
+			if(rbSimple.Checked || itemIndex >= lvValue.Items.Count)
+				return;
 			lvValue.Items.RemoveAt(itemIndex);
 			// Renumbers the following rows so the shown indexes stay contiguous after removal.
 			for(int i=itemIndex;i<lvValue.Items.Count;i++)
@@ -644,8 +656,8 @@ namespace OpcxmlClient
 
 				valueList.RemoveAt(itemIndex);
 
-				// Removing the last element leaves the list empty, and valueList[0] then throws.
-				Value = valueList.ToArray(valueList[0].GetType());
+				// The array keeps its element type, also when its last element is removed.
+				Value = valueList.ToArray(Value.GetType().GetElementType());
 			}
 		}
 	}

@@ -81,9 +81,12 @@ namespace AutoPoll.Tests
         public void AServerThatDoesNotAnswerPutsTheErrorInErrText()
         {
             page.Get();
-            page.Refresh("ServerId", "http://localhost:" + StandIn.FreePort() + "/OpcDaGateway.asmx");
+            page.Refresh("ServerId", StandIn.Unreachable);
             Assert.NotEqual("", page.Label("ErrText"));
             Assert.Equal("", page.Label("Item1Value"));
+
+            page.Refresh("ServerId", fixture.Server.Url.Replace("/OpcDaGateway.asmx", "/Other.asmx"));
+            Assert.Equal("The server is not one of the servers this page may call.", page.Label("ErrText"));
         }
 
         [Fact]

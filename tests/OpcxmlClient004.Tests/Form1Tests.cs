@@ -103,6 +103,9 @@ namespace OpcxmlClient004.Tests
                 Assert.Equal("Channel_1", path.Text);
                 Ui.Call(form, "ButtonBrowse_Click");
                 Assert.Equal(new[] { "+ Channel_1.Device_1", "" }, browse.Lines);
+                Ui.Get<CheckBox>(form, "cbBrowseFullNames").Checked = false;
+                Ui.Call(form, "ButtonBrowse_Click");
+                Assert.Equal(new[] { "+ Channel_1.Device_1", "" }, browse.Lines);
                 browse.SelectionStart = 4;
                 Ui.Call(form, "tbBrowse_Click");
                 Assert.Equal("Channel_1.Device_1", path.Text);
@@ -198,6 +201,9 @@ namespace OpcxmlClient004.Tests
                 });
                 Assert.Equal(new[] { "Channel_1.Device_1.Tag_1" }, Column(form, 0));
                 Assert.Equal("5", Column(form, 1)[0]);
+
+                Items(form).Items[0].Selected = false;
+                Assert.Null(Ui.Modal(() => Ui.Call(form, "lvRWData_Click"), d => { }));
             });
         }
 

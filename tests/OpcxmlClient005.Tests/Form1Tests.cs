@@ -140,6 +140,10 @@ namespace OpcxmlClient005.Tests
                 ComboBox pick = Get<ComboBox>(form, "cbSelHandle");
                 string[] names = { "SimulatedData.Ramp", "Channel_1.Device_1.Tag_1", "SimulatedData.Nope" };
                 Ui.SetRows(add, names);
+                Get<TextBox>(form, "tbSamplingRate").Text = "fast";
+                Ui.Call(form, "ButtonSubscriptionAdd_Click");
+                Assert.NotEqual("", Text(form, "tbSubscriptionRslt"));
+                Assert.Empty(Get<IEnumerable>(form, "SubscrDefs"));
                 Get<CheckBox>(form, "cbValuesOnReturn").Checked = true;
                 Get<CheckBox>(form, "cbBuffering").Checked = true;
                 Get<TextBox>(form, "tbSamplingRate").Text = "100";
@@ -190,6 +194,17 @@ namespace OpcxmlClient005.Tests
                     Assert.Equal("Refresh Request cancelled", Text(form, "tbRefreshRslt"));
                     Assert.Null(Get<object>(form, "RefreshAsyncState"));
                     WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
+
+                    // A cancelled request's reply leaves the newer request outstanding, and both lists their rows.
+                    Get<TextBox>(form, "tbHoldTime").Text = "1";
+                    Ui.Call(form, "ButtonRefresh_Click");
+                    Ui.Call(form, "ButtonRefreshCancel_Click");
+                    Get<TextBox>(form, "tbHoldTime").Text = "4";
+                    Ui.Call(form, "ButtonRefresh_Click");
+                    WaitFor(Get<Control>(form, "tbRefreshRslt"), "Server State");
+                    Assert.NotNull(Get<object>(form, "RefreshAsyncState"));
+                    for (int i = 0; i < 200 && Get<object>(form, "RefreshAsyncState") != null; i++) { Application.DoEvents(); Thread.Sleep(50); }
+                    Assert.All(refresh.Items.Cast<ListViewItem>(), r => Assert.Equal(5, r.SubItems.Count));
                 }
                 finally
                 {
@@ -212,20 +227,30 @@ namespace OpcxmlClient005.Tests
                 refresh.Items.Clear();
                 refresh.Items.Add("SimulatedData.Ramp").Tag = 12.5;
                 refresh.Items.Add("Channel_1.Device_1.Array_1").Tag = new[] { 1, 2, 3 };
+                refresh.Items.Add("Channel_1.Device_1.Array_1").Tag = new int[0];
 
                 Select(refresh, 0);
                 EditObjectValue dlg = (EditObjectValue)Ui.Modal(() => Ui.Call(form, "lvRefresh_Click"), d =>
                 {
                     Assert.True(Ui.Get<RadioButton>(d, "rbSimple").Checked);
                     Assert.Equal("double", Ui.Get<ComboBox>(d, "cobType").Text);
+                    Ui.Get<MenuItem>(d, "miAddElement").PerformClick();
+                    Ui.Get<MenuItem>(d, "miRemoveElement").PerformClick();
+                    Assert.Equal(12.5, ((EditObjectValue)d).Value);
                     Ui.Get<RadioButton>(d, "rbArray").Checked = true;
                     Assert.Equal(new[] { 12.5 }, ((EditObjectValue)d).Value);
                     Ui.Get<ComboBox>(d, "cobType").SelectedItem = "string";
                     Assert.Equal(new[] { "12.5" }, ((EditObjectValue)d).Value);
+                    Ui.Get<ComboBox>(d, "cobType").SelectedItem = "boolean";
+                    Assert.Equal(new[] { "12.5" }, ((EditObjectValue)d).Value);
+                    Assert.Equal("string", Ui.Get<ComboBox>(d, "cobType").Text);
                     Ui.Get<MenuItem>(d, "miAddElement").PerformClick();
                     Assert.Equal(new[] { "12.5", "12.5" }, ((EditObjectValue)d).Value);
                     Ui.Get<MenuItem>(d, "miRemoveElement").PerformClick();
                     Assert.Equal(1, ((Array)((EditObjectValue)d).Value).Length);
+                    Ui.Get<MenuItem>(d, "miRemoveElement").PerformClick();
+                    Ui.Get<MenuItem>(d, "miRemoveElement").PerformClick();
+                    Assert.Equal(new string[0], ((EditObjectValue)d).Value);
                     Ui.Click(d, "OK");
                 });
                 Assert.Equal(DialogResult.OK, dlg.DialogResult);
@@ -255,6 +280,14 @@ namespace OpcxmlClient005.Tests
                     Assert.Equal("int", lv.Items[0].SubItems[2].Text);
                     Ui.Get<RadioButton>(d, "rbSimple").Checked = true;
                     Assert.Equal(1, edit.Value);
+                });
+
+                Select(refresh, 2);
+                Ui.Modal(() => Ui.Call(form, "lvRefresh_Click"), d =>
+                {
+                    Assert.True(Ui.Get<RadioButton>(d, "rbArray").Checked);
+                    Assert.Equal("int", Ui.Get<ComboBox>(d, "cobType").Text);
+                    Assert.Equal(new int[0], ((EditObjectValue)d).Value);
                 });
             });
         }

@@ -48,8 +48,17 @@ Public Class PageTests
     Public Sub AServerThatDoesNotAnswerGivesTheErrorPage()
         Dim page As PageHost = fixture.Page
         page.Get()
-        page.Refresh("http://localhost:" & StandIn.FreePort() & "/OpcDaGateway.asmx")
+        page.Refresh(StandIn.Unreachable)
         Assert.Equal(HttpStatusCode.InternalServerError, page.StatusCode)
         Assert.DoesNotContain("Item1Name", page.Html)
+    End Sub
+
+    <Fact>
+    Public Sub AServerNotInTheServersSettingIsRefused()
+        Dim page As PageHost = fixture.Page
+        page.Get()
+        page.Refresh(fixture.Server.Url.Replace("/OpcDaGateway.asmx", "/Other.asmx"))
+        Assert.Equal(HttpStatusCode.InternalServerError, page.StatusCode)
+        Assert.Contains("The server is not one of the servers this page may call.", page.Html)
     End Sub
 End Class

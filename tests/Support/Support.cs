@@ -43,6 +43,9 @@ namespace TestSupport
             }
         }
 
+        /// <summary>A server URL that no one answers, which the page copies may call.</summary>
+        public static readonly string Unreachable = "http://localhost:" + FreePort() + "/OpcDaGateway.asmx";
+
         public static int FreePort()
         {
             TcpListener l = new TcpListener(IPAddress.Loopback, 0);
@@ -72,7 +75,8 @@ namespace TestSupport
     }
 
     /// <summary>
-    /// A copy of a page folder, its ServerId pointed at the given server, served by
+    /// A copy of a page folder, its ServerId pointed at the given server, which its Web.config
+    /// allows beside StandIn.Unreachable, served by
     /// tools/serve-page.sh, with one browser session.
     /// </summary>
     public sealed class PageHost : IDisposable
@@ -88,8 +92,9 @@ namespace TestSupport
             Directory.CreateDirectory(Path.Combine(copy, "bin"));
             foreach (string f in Directory.GetFiles(source).Concat(Directory.GetFiles(Path.Combine(source, "bin"))))
                 File.Copy(f, copy + f.Substring(source.Length));
-            string aspx = Path.Combine(copy, "WebForm1.aspx");
+            string aspx = Path.Combine(copy, "WebForm1.aspx"), config = Path.Combine(copy, "Web.config");
             File.WriteAllText(aspx, File.ReadAllText(aspx).Replace("http://localhost:8087/OpcDaGateway.asmx", serverUrl));
+            File.WriteAllText(config, File.ReadAllText(config).Replace("http://localhost:8087/OpcDaGateway.asmx", serverUrl + " " + StandIn.Unreachable));
             int port = StandIn.FreePort();
             Url = "http://127.0.0.1:" + port + "/WebForm1.aspx";
             process = StandIn.Start("bash", Path.Combine(StandIn.Root, "tools/serve-page.sh") + " " + copy + " " + port);
