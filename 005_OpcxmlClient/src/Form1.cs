@@ -2522,32 +2522,24 @@ namespace OpcxmlClient
                   lvSubscriptionAdd.Items[i].SubItems.RemoveAt(1);
                i++;
             }
-         }
-         catch (Exception ex)
-         {
-            tbSubscriptionRslt.Text = ex.Message;
-            return;
-         }
 
-         RequestOptions ro = new RequestOptions();
-         ro.ReturnItemTime = true;
-         ro.ReturnItemName = true;
-         ro.LocaleID = LocaleId;
-         ro.ClientRequestHandle =ClientHandle;
+            RequestOptions ro = new RequestOptions();
+            ro.ReturnItemTime = true;
+            ro.ReturnItemName = true;
+            ro.LocaleID = LocaleId;
+            ro.ClientRequestHandle =ClientHandle;
 
-         string subsHandle;
-         SubscribeReplyItemList results;
-         OPCError[] errors;
-         ReplyBase rb;
-         OpcXmlDaSrv Service;
-         DateTime clientReqTime;
-         string str;
-         bool returnValues = this.cbValuesOnReturn.Checked;
-         statusBarAccess.Text = "Waiting for Service Reply";
-         tbSubscriptionRslt.Text = "";
-         base.Update();
-         try
-         {
+            string subsHandle;
+            SubscribeReplyItemList results;
+            OPCError[] errors;
+            ReplyBase rb;
+            OpcXmlDaSrv Service;
+            DateTime clientReqTime;
+            string str;
+            bool returnValues = this.cbValuesOnReturn.Checked;
+            statusBarAccess.Text = "Waiting for Service Reply";
+            tbSubscriptionRslt.Text = "";
+            base.Update();
             Service = new OpcXmlDaSrv();
             clientReqTime = DateTime.Now;
             rb = Service.Subscribe(ro, sd.sList, returnValues, 
