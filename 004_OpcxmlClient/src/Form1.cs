@@ -22,10 +22,9 @@ namespace OpcxmlClient
 			try 
 			{
 				AppSettingsReader ar = new AppSettingsReader() ;
-				string dummy = "" ;
 				// GetValue throws when the key is missing, so the catch turns a missing key into
 				// null.
-				o = ar.GetValue("ServiceURL", dummy.GetType() );
+				o = ar.GetValue("ServiceURL", typeof(string) );
 			}
 			catch 
 			{
@@ -43,11 +42,10 @@ namespace OpcxmlClient
 		public string GetLocaleIdConfig()
 		{
 			AppSettingsReader ar = new AppSettingsReader() ;
-			string dummy = "" ;
 			Object o ;
 			try 
 			{
-				o = ar.GetValue("LocaleId", dummy.GetType() );
+				o = ar.GetValue("LocaleId", typeof(string) );
 			}
 			catch 
 			{
@@ -61,11 +59,10 @@ namespace OpcxmlClient
 		public string GetWritePasswordConfig()
 		{
 			AppSettingsReader ar = new AppSettingsReader() ;
-			string dummy = "" ;
 			Object o ;
 			try 
 			{
-				o = ar.GetValue("WritePassword", dummy.GetType() );
+				o = ar.GetValue("WritePassword", typeof(string) );
 			}
 			catch 
 			{

@@ -1809,9 +1809,7 @@ namespace OpcxmlClient
                // Get the AppSettings section.
                AppSettingsReader appreader = new AppSettingsReader();
 
-               string Str="";
-
-               val = appreader.GetValue("ServiceURL", Str.GetType());
+               val = appreader.GetValue("ServiceURL", typeof(string));
             }
          catch
          {
@@ -1821,7 +1819,7 @@ namespace OpcxmlClient
          {
             return(null);
          }
-         return(((val.ToString())));
+         return(val.ToString());
 
       }
       public static string GetServiceURL()
@@ -1842,12 +1840,10 @@ namespace OpcxmlClient
 
          AppSettingsReader appreader = new AppSettingsReader();
 
-         string Str="";
-
          object val;
          try
          {
-            val = appreader.GetValue("LocaleId", Str.GetType());
+            val = appreader.GetValue("LocaleId", typeof(string));
          }
          catch
          {
@@ -1858,7 +1854,7 @@ namespace OpcxmlClient
          {
             return(null);
          }
-         return( ( (string) (val.ToString() ) ) );
+         return(val.ToString());
 
          
       }
@@ -1874,12 +1870,10 @@ namespace OpcxmlClient
 
          AppSettingsReader appreader = new AppSettingsReader();
 
-         string Str="";
-
          object val;
          try
          {
-            val = appreader.GetValue("WritePassword", Str.GetType());
+            val = appreader.GetValue("WritePassword", typeof(string));
          }
          catch
          {
@@ -1891,7 +1885,7 @@ namespace OpcxmlClient
             return(null);
          }
 
-         return( (string) ( val.ToString() ) );
+         return(val.ToString());
 
 
       }
