@@ -873,8 +873,7 @@ namespace OpcxmlClient
 				}
 
 				//
-				string iv ;
-				iv = "" ;
+				string iv = "" ;
 				if ( status.SupportedInterfaceVersions != null )
 				{
 					foreach ( interfaceVersion version in status.SupportedInterfaceVersions )
@@ -885,14 +884,10 @@ namespace OpcxmlClient
 				}
 
 				// Add timestamps
-				string servstarttime = "" ;
-				servstarttime = "Server started at :\t" + MsTimeString( status.StartTime) + "\r\n"  ;
-				string servstate = "" ;
-				servstate = "Server State :\t" + reply.ServerState.ToString() + "\r\n" ; 
-				string rcvtime = "" ;
-				rcvtime = "Receive Time :\t" + MsTimeString( reply.RcvTime) + "\r\n"  ;
-				string systime = "" ;
-				systime = "Reply Time :\t" + MsTimeString( reply.ReplyTime) + "\r\n"  ;
+				string servstarttime = "Server started at :\t" + MsTimeString( status.StartTime) + "\r\n"  ;
+				string servstate = "Server State :\t" + reply.ServerState.ToString() + "\r\n" ; 
+				string rcvtime = "Receive Time :\t" + MsTimeString( reply.RcvTime) + "\r\n"  ;
+				string replytime = "Reply Time :\t" + MsTimeString( reply.ReplyTime) + "\r\n"  ;
 
 				tbCmdSrvStatus.Text = "Vendors :    \t" + status.VendorInfo +
 					"\r\nProduct Version :\t" + status.ProductVersion +
@@ -900,7 +895,7 @@ namespace OpcxmlClient
 					"\r\nInterface Version :\t" + iv +
 					"\r\nLocale Ids     :\t" + Locales +
 					"\r\n" + servstarttime + "\r\n" + servstate + 
-					rcvtime + systime + "Revised Locale Id:\t" + reply.RevisedLocaleID ;
+					rcvtime + replytime + "Revised Locale Id:\t" + reply.RevisedLocaleID ;
 			}
 			catch( Exception excep ) 
 			{

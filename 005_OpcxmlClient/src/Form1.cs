@@ -1776,17 +1776,17 @@ namespace OpcxmlClient
                   iv += ",  ";
                iv += i;
             }
-            string st = "Server started at :\t" + MsTimeString(ss.StartTime) + "\r\n";
-            string ss_s = "Server State :\t" + rb.ServerState + "\r\n";
-            string ss_r = "Receive Time :\t" + MsTimeString(rb.RcvTime) + "\r\n";
-            string ss_rp = "Reply Time :\t" + MsTimeString(rb.ReplyTime) + "\r\n";
+            string servstarttime = "Server started at :\t" + MsTimeString(ss.StartTime) + "\r\n";
+            string servstate = "Server State :\t" + rb.ServerState + "\r\n";
+            string rcvtime = "Receive Time :\t" + MsTimeString(rb.RcvTime) + "\r\n";
+            string replytime = "Reply Time :\t" + MsTimeString(rb.ReplyTime) + "\r\n";
             tbCmdSrvStatus.Text =
                "Vendor :     \t" + ss.VendorInfo + 
                "\r\nProduct Version :\t" +  ss.ProductVersion +
                "\r\nStatus Info :\t" + ss.StatusInfo +
                "\r\nInterface Version :\t" + iv +
                "\r\nLocale Ids     :\t" + lcid +
-               "\r\n" + st + "\r\n" + ss_s + ss_r + ss_rp +
+               "\r\n" + servstarttime + "\r\n" + servstate + rcvtime + replytime +
                "Revised Locale Id:\t" + rb.RevisedLocaleID;
          }
          catch(Exception ex)
