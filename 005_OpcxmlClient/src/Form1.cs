@@ -326,7 +326,7 @@ namespace OpcxmlClient
       private void menuLocaleID_Click(object sender, System.EventArgs e)
       {
           ConfigLocaleId dlg = new ConfigLocaleId();
-          dlg.Location = base.Location + new Size(80, 50);
+          dlg.Location = this.Location + new Size(80, 50);
           dlg.ShowDialog();
           
       }
@@ -334,7 +334,7 @@ namespace OpcxmlClient
       private void menuClientHandle_Click(object sender, System.EventArgs e)
       {
          ConfigClientHandle dlg = new ConfigClientHandle();
-         dlg.Location = base.Location + new Size(80, 50);
+         dlg.Location = this.Location + new Size(80, 50);
          dlg.ShowDialog();
 
       }
@@ -342,61 +342,61 @@ namespace OpcxmlClient
       private void menuHelpConfig_Click(object sender, EventArgs e)
       {
          HelpConfig dlg = new HelpConfig();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
       private void menuHelpTrouble_Click(object sender, EventArgs e)
       {
          HelpTrouble dlg = new HelpTrouble();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
 
       private void menuHelpGetStatus_Click(object sender, System.EventArgs e)
       {
          HelpGetStatus dlg = new HelpGetStatus();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
 
       private void menuHelpBrowse_Click(object sender, System.EventArgs e)
       {
          HelpBrowse dlg = new HelpBrowse();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
       private void menuHelpRead_Click(object sender, System.EventArgs e)
       {
          HelpRead dlg = new HelpRead();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
 
       private void menuHelpWrite_Click(object sender, System.EventArgs e)
       {
          HelpWrite dlg = new HelpWrite();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
 
       private void menuHelpAbout_Click(object sender, System.EventArgs e)
       {
          HelpAbout dlg = new HelpAbout();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
 
       private void menuHelpUsage_Click(object sender, System.EventArgs e)
       {
          HelpUsage dlg = new HelpUsage();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
 
       private void menuHelpOverview_Click(object sender, System.EventArgs e)
       {
          HelpOverview dlg = new HelpOverview();
-         dlg.Location = base.Location + new Size(120, 50);
+         dlg.Location = this.Location + new Size(120, 50);
          dlg.ShowDialog();
       }
 
@@ -1757,7 +1757,7 @@ namespace OpcxmlClient
             {
             statusBarAccess.Text = "Waiting for Service Reply";
             tbCmdSrvStatus.Text = "";
-            base.Update();
+            this.Update();
             rb = Service.GetStatus(LocaleId, ClientHandle, out ss);
             statusBarAccess.Text = "";
             string lcid = "";
@@ -1922,7 +1922,7 @@ namespace OpcxmlClient
 
          statusBarAccess.Text = "Waiting for Service Reply";
          tbBrowseReply.Text = "";
-         base.Update();
+         this.Update();
          DateTime clientReqTime = DateTime.Now;
          try
          {
@@ -2028,7 +2028,7 @@ namespace OpcxmlClient
             Service = new OpcXmlDaSrv();
             statusBarAccess.Text = "Waiting for Service Reply";
             tbCmdResult.Text = "";
-            base.Update();
+            this.Update();
             clientReqTime = DateTime.Now;
             rb = Service.Read(ro, items, out results, out errors);
             DateTime clientReplyTime = DateTime.Now;
@@ -2148,7 +2148,7 @@ namespace OpcxmlClient
 
         statusBarAccess.Text = "Waiting for Service Reply";
         tbCmdResult.Text = "";
-        base.Update();
+        this.Update();
          try
          {
             Service = new OpcXmlDaSrv();
@@ -2271,7 +2271,7 @@ namespace OpcxmlClient
          if (lvRWData.SelectedIndices.Count > 0)
          {
             RWItemModify DlgRWItem = new RWItemModify(ref this.lvRWData, lvRWData.SelectedIndices[0]);
-            DlgRWItem.Location = base.Location + new Size(50,350);
+            DlgRWItem.Location = this.Location + new Size(50,350);
             DlgRWItem.ShowDialog();
          }
       }
@@ -2393,7 +2393,7 @@ namespace OpcxmlClient
          if (lvSubscriptionAdd.SelectedIndices.Count > 0)
          {
             RWItemModify DlgRWItem = new RWItemModify( ref this.lvSubscriptionAdd, lvSubscriptionAdd.SelectedIndices[0]);
-            DlgRWItem.Location = base.Location + new Size(50,350);
+            DlgRWItem.Location = this.Location + new Size(50,350);
             DlgRWItem.ShowDialog();
          }
       }
@@ -2533,7 +2533,7 @@ namespace OpcxmlClient
             bool returnValues = this.cbValuesOnReturn.Checked;
             statusBarAccess.Text = "Waiting for Service Reply";
             tbSubscriptionRslt.Text = "";
-            base.Update();
+            this.Update();
             Service = new OpcXmlDaSrv();
             clientReqTime = DateTime.Now;
             rb = Service.Subscribe(ro, sd.sList, returnValues, 
@@ -2650,7 +2650,7 @@ namespace OpcxmlClient
          System.Collections.IEnumerator enm = SubscrDefs.GetEnumerator();
          SubscriptionDef sd = null;
          tbSubscriptionRslt.Text = "";
-         base.Update();
+         this.Update();
          try
          {
             // Finds the definition whose handle matches the combo text; the break stops
@@ -2662,7 +2662,7 @@ namespace OpcxmlClient
                   string sci = sd.ClientReqHandle;
                   OpcXmlDaSrv Service = new OpcXmlDaSrv();
                   statusBarAccess.Text = "Waiting for Service Reply";
-                  base.Update();
+                  this.Update();
                   Service.SubscriptionCancel(sd.SubscriptionHandle, ref sci);
                   statusBarAccess.Text = "";
                   // Removing the handle from the combo before selecting index 0 makes the
@@ -2753,7 +2753,7 @@ namespace OpcxmlClient
             this.lvRefresh.Items.Clear();
             statusBarAccess.Text = "Waiting for Service Reply";
             tbRefreshRslt.Text = "";
-            base.Update();
+            this.Update();
             // The hold time is given in seconds and added to the current time, e.g. a hold time of
             // 5 gives a deadline 5 s from now; it must parse as a base-10 integer.
             clientReqTime = DateTime.Now.AddSeconds(Convert.ToInt32(tbHoldTime.Text, 10));
@@ -2910,7 +2910,7 @@ namespace OpcxmlClient
 
          statusBarAccess.Text = "Waiting for Service Reply";
          tbGetPropertiesResult.Text = "";
-         base.Update();
+         this.Update();
 
          //Do Service.GetProperties
          PropertyReplyList[] results;
@@ -3041,7 +3041,7 @@ namespace OpcxmlClient
          {
             int j = lvProperties.SelectedIndices[0];
             GetPropChangeItem DlgPropItem = new GetPropChangeItem(ref this.lvProperties, j);
-            DlgPropItem.Location = base.Location + new Size(50,350);
+            DlgPropItem.Location = this.Location + new Size(50,350);
             DlgPropItem.ShowDialog();
          }
       }
@@ -3051,7 +3051,7 @@ namespace OpcxmlClient
          if( lvProperties.SelectedIndices.Count > 0)
          {
             GetPropChangeItem DlgPropItem = new GetPropChangeItem(ref this.lvProperties, lvProperties.SelectedIndices[0]);
-            DlgPropItem.Location = base.Location + new Size(100,250);
+            DlgPropItem.Location = this.Location + new Size(100,250);
             DlgPropItem.ShowDialog();
          }
       }
@@ -3085,7 +3085,7 @@ namespace OpcxmlClient
             int j = lvRefresh.SelectedIndices[0];
             object val = lvRefresh.Items[j].Tag;
             EditObjectValue DlgSetValue = new EditObjectValue(val);
-            DlgSetValue.Location = base.Location + new Size(50,350);
+            DlgSetValue.Location = this.Location + new Size(50,350);
             DlgSetValue.ShowDialog();
          }
       }
