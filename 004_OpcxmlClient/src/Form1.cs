@@ -1221,15 +1221,15 @@ namespace OpcxmlClient
 				endpos ++ ; 
 				if ( endpos >= browsetext.Length ) break;
 			}
-			string browsetext2 = browsetext.Substring(startpos,endpos-startpos) ;
+			string line = browsetext.Substring(startpos,endpos-startpos) ;
 			// Branch lines are written as "+ " plus the path; picking one pushes that path to the
 			// top of the item path list for the next browse.
-			if ( browsetext2.StartsWith("+ ") ) 
+			if ( line.StartsWith("+ ") ) 
 			{
 				// Mono keeps the selected index when an item is inserted before it, so clear it
 				// first or selecting index 0 changes nothing.
 				cbBrowseItemPath.SelectedIndex=-1 ;
-				cbBrowseItemPath.Items.Insert(0,browsetext2.Substring(2) );
+				cbBrowseItemPath.Items.Insert(0,line.Substring(2) );
 				cbBrowseItemPath.SelectedIndex=0 ;			
 			}
 

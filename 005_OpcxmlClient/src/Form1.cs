@@ -2194,57 +2194,57 @@ namespace OpcxmlClient
       {
          // Expands the click position to the whole line it falls on; characters below 0x20 (CR,
          // LF) mark the line ends.
-         int as_Org = tbBrowse.SelectionStart;
-         int as_Ziel = as_Org + tbBrowse.SelectionLength;
-         int len = 0;
+         int selStart = tbBrowse.SelectionStart;
+         int selEnd = selStart + tbBrowse.SelectionLength;
+         int end = 0;
          string s;
 
          s = tbBrowse.Text;
 
          // A click past the last character is moved back onto the text; up to two steps back skip
          // the CR LF pair when the click is at a line end.
-         if (as_Org >= tbBrowse.TextLength)
-            as_Org -= 1;
+         if (selStart >= tbBrowse.TextLength)
+            selStart -= 1;
 
-         if (as_Org < 0) return;
+         if (selStart < 0) return;
 
-         if (s[as_Org] < 0x20)
-            as_Org -= 1;
+         if (s[selStart] < 0x20)
+            selStart -= 1;
 
-         if (as_Org < 0) return;
+         if (selStart < 0) return;
 
-         if (s[as_Org] < 0x20)
-            as_Org -= 1;
+         if (s[selStart] < 0x20)
+            selStart -= 1;
 
-         if (as_Org < 0) return;
+         if (selStart < 0) return;
          int start;
          // Walks back to the first character of the line; if a control character stops it, start
          // is moved one past it, while start 0 means the line begins the text.
-         for (start = as_Org;  s[start] >= 0x20; start--)
+         for (start = selStart;  s[start] >= 0x20; start--)
          {
             if (start == 0) break;
          }
          if (start != 0)
             start += 1;
 
-         for (len = as_Org; (len < s.Length) && (s[len] >= 0x20); len++) ;
+         for (end = selStart; (end < s.Length) && (s[end] >= 0x20); end++) ;
 
-         int len1;
+         int selLineEnd;
          // The selection end is also extended to its line end, so a drag over several lines
          // selects whole lines.
-         for (len1 = as_Ziel; (len1 < s.Length) && (s[len1] >= 0x20); len1++) ;
+         for (selLineEnd = selEnd; (selLineEnd < s.Length) && (s[selLineEnd] >= 0x20); selLineEnd++) ;
 
-         tbBrowse.Select(start, len1 - start); // selektiert Zeile + CR LF
+         tbBrowse.Select(start, selLineEnd - start); // selektiert Zeile + CR LF
 
-         string s1 = s.Substring(start, len - start);
+         string line = s.Substring(start, end - start);
          // Lines starting with "+ " are branches; their path without the prefix becomes the new
          // browse path, newest first.
-         if (s1.StartsWith("+ "))
+         if (line.StartsWith("+ "))
          {
             // Mono keeps the selected index when an item is inserted before it, so clear it
             // first or selecting index 0 changes nothing.
             cbBrowseItemPath.SelectedIndex = -1;
-            cbBrowseItemPath.Items.Insert(0, s1.Substring(2));
+            cbBrowseItemPath.Items.Insert(0, line.Substring(2));
             cbBrowseItemPath.SelectedIndex = 0;
          }      
       }
@@ -2749,7 +2749,7 @@ namespace OpcxmlClient
                tbRefreshRslt.Text = "No subscription selected.";
                return;
             }
-            OpcXmlDaSrv Service1 = new OpcXmlDaSrv();
+            OpcXmlDaSrv Service = new OpcXmlDaSrv();
             this.lvRefresh.Items.Clear();
             statusBarAccess.Text = "Waiting for Service Reply";
             tbRefreshRslt.Text = "";
@@ -2764,7 +2764,7 @@ namespace OpcxmlClient
             tbRefreshRslt.Text = "Waiting for Refresh Reply";
             // The call returns at once; RefreshReply runs when the server answers, or when the
             // wait time in milliseconds passes.
-            Service1.BeginSubscriptionPolledRefresh(
+            Service.BeginSubscriptionPolledRefresh(
                ro, SubsHandles, clientReqTime, true, 
                Convert.ToInt32(tbWaitTime.Text),cbAllItems.Checked,
                cb, RefreshAsyncState);
@@ -2797,10 +2797,10 @@ namespace OpcxmlClient
             SubscribePolledRefreshReplyItemList[] results;
             OPCError[] errors;
             ReplyBase rb;
-            OpcXmlDaSrv Service2= new OpcXmlDaSrv();
+            OpcXmlDaSrv Service = new OpcXmlDaSrv();
             // A new proxy instance ends the call; the IAsyncResult carries the pending request, so
             // the one that began it is not needed.
-            rb = Service2.EndSubscriptionPolledRefresh(ar, out invalidSubscriptionHandles,
+            rb = Service.EndSubscriptionPolledRefresh(ar, out invalidSubscriptionHandles,
                out results, out errors, out dataBufferOverflow);
             DateTime clientReplyTime = DateTime.Now;
             statusBarAccess.Text = "";
