@@ -376,8 +376,7 @@ namespace OpcxmlClient
 				// is an object[] and its first element is taken directly.
 				if(lvValue.Items[0].SubItems.Count > 2)
 				{
-					object o = ((object[])Value)[0];
-					Value = o;
+					Value = ((object[])Value)[0];
 				}
 				else
 				{
@@ -440,16 +439,14 @@ namespace OpcxmlClient
 			Value = newList.ToArray(type);
 		}
 		/// <summary>
-		/// initializes the array of values
+		/// initializes the array of anyType values
 		/// </summary>
 		private void ValueAsStruc()
 		{
 			ArrayList list = new ArrayList();
 			if(!Value.GetType().IsArray)
 			{	
-				object value = new object();
-				value = Value;
-				list.Add(value);
+				list.Add(Value);
 			}
 			else
 			{
@@ -457,9 +454,7 @@ namespace OpcxmlClient
 				oldList.AddRange((Array)Value);
 				foreach(object o in oldList)
 				{
-					object value = new object();
-					value = o;
-					list.Add(value);
+					list.Add(o);
 				}
 			}
 
@@ -480,10 +475,10 @@ namespace OpcxmlClient
 			{
 				if(rbSimple.Checked)
 				{
-					string type = lvValue.Items[0].Text;
+					string text = lvValue.Items[0].Text;
 					// Converts the text shown in the row, not Value. A null result leaves Value
 					// unchanged, and the row is reset to its text.
-					object o = OPCDX.Convert.ChangeType(type, allTypesQN[cobType.SelectedIndex]);					
+					object o = OPCDX.Convert.ChangeType(text, allTypesQN[cobType.SelectedIndex]);					
 					if(o != null)
 						Value = o;
 					lvValue.Items[0].Text = Value.ToString();
@@ -492,7 +487,6 @@ namespace OpcxmlClient
 				{
 					ArrayList list = new ArrayList();
 					list.AddRange((Array)Value);
-					int itemCount = list.Count;
 					ArrayList newList = new ArrayList();
 					for(int i=0;i<list.Count;i++)
 					{
@@ -533,9 +527,7 @@ namespace OpcxmlClient
 		/// </summary>
 		private void lvValue_MouseDown(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
-			int x = e.X;
-			int y = e.Y;
-			ListViewItem item = lvValue.GetItemAt(x, y);
+			ListViewItem item = lvValue.GetItemAt(e.X, e.Y);
 			if(item == null) return;
 			
 			itemIndex = item.Index;
