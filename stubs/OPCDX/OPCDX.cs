@@ -1,5 +1,5 @@
 // STAND-IN: not the OPCDX library. It holds only the members of OPCDX.Type and OPCDX.Convert that
-// 005's value editor (editobjectvalue.cs) calls: the .NET simple types mapped to their XML Schema
+// 005's value editor (EditObjectValue.cs) calls: the .NET simple types mapped to their XML Schema
 // names, and real conversions between them.
 using System.Globalization;
 using System.Xml;
