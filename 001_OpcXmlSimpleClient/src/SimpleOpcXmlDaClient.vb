@@ -30,8 +30,7 @@ Friend Module SimpleOpcXmlDaClient
             Console.WriteLine("                     " + "Status:  " + status.StatusInfo)
         End If
         ' Prepare for a read operation
-        Dim myOptions As RequestOptions = New RequestOptions _
-        ()
+        Dim myOptions As RequestOptions = New RequestOptions()
         myOptions.ClientRequestHandle = "test"
         myOptions.ReturnErrorText = True
         ' The loop prints ItemName from the reply, so the request asks the server to return
@@ -66,13 +65,13 @@ Friend Module SimpleOpcXmlDaClient
                     ' An item with an ErrorID prints the error's local name instead of a
                     ' value. Convert.ToString turns a Nothing value into an empty string.
                     If readItemList(0).Items(i).ErrorID Is Nothing Then
-                        Console.WriteLine(CStr(readItemList(0).Items(i).ItemName) + " = " + Convert.ToString(readItemList(0).Items(i).Value))
+                        Console.WriteLine(readItemList(0).Items(i).ItemName + " = " + Convert.ToString(readItemList(0).Items(i).Value))
                     Else
-                        Console.WriteLine(CStr(readItemList(0).Items(i).ItemName) + " = " + CStr(readItemList(0).Items(i).ErrorID.Name))
+                        Console.WriteLine(readItemList(0).Items(i).ItemName + " = " + readItemList(0).Items(i).ErrorID.Name)
                     End If
                 Next
-            Catch wee As Exception
-                Console.WriteLine("Error:  " + wee.Message)
+            Catch ex As Exception
+                Console.WriteLine("Error:  " + ex.Message)
             End Try
             ' Waits 2000 ms, two seconds, between reads.
             Thread.Sleep(2000)
