@@ -2234,7 +2234,7 @@ namespace OpcxmlClient
          // selects whole lines.
          for (selLineEnd = selEnd; (selLineEnd < s.Length) && (s[selLineEnd] >= 0x20); selLineEnd++) ;
 
-         tbBrowse.Select(start, selLineEnd - start); // selektiert Zeile + CR LF
+         tbBrowse.Select(start, selLineEnd - start); // selects the whole lines
 
          string line = s.Substring(start, end - start);
          // Lines starting with "+ " are branches; their path without the prefix becomes the new
